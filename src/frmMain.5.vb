@@ -1,0 +1,786 @@
+Imports System.IO
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+
+
+    ''' <summary>
+    ''' Only digits, "." and backspace get through. Setting KeyChar to Chr(0) drops any other key.
+    ''' </summary>
+    Private Sub txtCps_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim KeyCode As Integer = Asc(e.KeyChar)
+
+        Select Case KeyCode
+
+            Case Asc(".")
+            Case Asc("0") To Asc("9")
+            Case 8
+                ' Backspace
+            Case Else
+                e.KeyChar = Chr(0)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Menus and toolbar stay disabled during the exchange so that no second command can start
+    ''' while this one waits for a reply.
+    ''' </summary>
+    Private Sub btnMonRead_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            msp1.Enabled = False
+            tspTool.Enabled = False
+            ReadMonitor()
+            ShowTssl("Read input success.")
+
+        Catch ex As Exception
+            ShowTssl("Error! " & ex.ToString)
+        Finally
+            msp1.Enabled = True
+            tspTool.Enabled = True
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Address 0100, length 0004: the four returned bytes are read as one single. An empty reply
+    ''' returns False and leaves Ai.Value unchanged.
+    ''' </summary>
+    Public Function ReadMonitor() As Boolean
+        Try
+            Dim strReadInput As String = String.Empty
+
+            strReadInput = SendCommand("R", "01000004", -1, -1)
+
+            If strReadInput <> String.Empty Then
+                data.Ai.Value = HexSubSng(strReadInput, 0, 4)
+                Return True
+            Else
+                Return False
+            End If
+        Catch ex As Exception
+            ShowTssl("Error! " & "Func ReadMonitor : " & ex.ToString)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Writes an INI-style text file of port and AI settings. Cancelling the dialog returns True,
+    ''' so callers report no failure. The writer is closed in the inner Finally, even when a write
+    ''' throws.
+    ''' </summary>
+    Private Function SaveFile() As Boolean
+        Dim path As StreamWriter
+        Try
+            sfdl1.Filter = "SC20 ( *.SC20 )|*.SC20"
+
+            If sfdl1.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+                path = New StreamWriter(New FileStream(sfdl1.FileName, FileMode.Create))
+
+                Try
+
+                    With data.PortConfig
+                        path.WriteLine("[ZALDEDOR]" & vbNewLine)
+
+                        path.WriteLine(vbNewLine & "[Common]")
+                        path.WriteLine("Model=SC20")
+                        path.WriteLine("FileType=ProgramConfig")
+                        path.WriteLine("Version=1.3.0" & vbNewLine)
+
+
+                        path.WriteLine(vbNewLine & "[SystemConfig]")
+                        path.WriteLine(vbNewLine & "[PortCFG]")
+                        path.Write("StationNo=") : path.WriteLine(CInt(.StationNo))
+                        path.Write("BaudRate=") : path.WriteLine(CInt(.BaudRate))
+                        path.Write("DataBit=") : path.WriteLine(CInt(.DataBit))
+                        path.Write("Parity=") : path.WriteLine(CInt(.Parity))
+                        path.Write("StopBit=") : path.WriteLine(CInt(.StopBit))
+                        path.Write("Protocol=") : path.WriteLine(CInt(.Protocol))
+                    End With
+
+                    With data.Ai
+                        path.WriteLine(vbNewLine & "[AiCFG]")
+                        path.WriteLine("Number=1")
+
+                        path.WriteLine(vbNewLine & "[Ai1]")
+                        ' The file stores the type in Direct form, while SetModAll sends the
+                        ' Module_ form to the device.
+                        path.Write("Type=") : path.WriteLine(CInt(.Type(clsAiData.enmTypeMode.Direct)))
+                        path.Write("Name=") : path.WriteLine(EnCodeStr(.AiName))
+                        path.Write("Unit=") : path.WriteLine(EnCodeStr(.Unit))
+                        path.Write("Point=") : path.WriteLine(CInt(.Point))
+                        path.Write("MaxIn=") : path.WriteLine(.MaxIn)
+                        path.Write("MinIn=") : path.WriteLine(.MinIn)
+                        path.Write("MaxScale=") : path.WriteLine(.MaxScal)
+                        path.Write("MinScale=") : path.WriteLine(.MinScal)
+                    End With
+
+
+                    ShowTssl("Successful. Save File complete.")
+                    Return True
+                Catch ex As Exception
+                    ShowTssl("Error! Func SaveFile : " & ex.ToString)
+                    Return False
+                Finally
+                    path.Close()
+                End Try
+            Else
+                ShowTssl("Cancel by user.")
+                Return True
+            End If
+
+        Catch ex As Exception
+            ShowTssl("Error! Func SaveFile : " & ex.ToString)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns the text between "strProperty=" and the next line break. The first match anywhere in
+    ''' strMinor is used. A missing key, or a value on the last line with no line break after it,
+    ''' gives "".
+    ''' </summary>
+    Private Function RdMinor(ByVal strMinor As String, ByVal strProperty As String) As String
+        Dim intPos, intPos2, intLen As Integer
+
+        intPos = 0
+        intPos2 = 0
+        intLen = 0
+
+        RdMinor = ""
+        strProperty = strProperty + "="
+        intPos = strMinor.IndexOf(strProperty)     'หาตำแหน่งเริ่มต้น
+
+        If intPos <> -1 Then                        'ถ้าหาเจอ
+            intPos = intPos + strProperty.Length    'คำนวณตำแหน่งเริ่มต้นใหม่ + ความยาว strProperty
+
+            intPos2 = strMinor.IndexOf(vbNewLine, intPos)   'หาตำแหน่งสิ้นสุด
+
+            If intPos2 <> -1 Then
+                intLen = intPos2 - intPos           'คำนวณความยาว
+                RdMinor = strMinor.Substring(intPos, intLen)    'ก๊อป
+            End If
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Splits one read or write into chunks of at most intCrop units. strInput is 4 hex digits of
+    ''' start address, 4 hex digits of length, then for "W" two hex characters of data per unit.
+    ''' Example: address 0100, length 0102 (258) and intCrop 255 give two requests, 0100/00FF then
+    ''' 01FF/0003. Returns "" for any mode other than "R" or "W".
+    ''' </summary>
+    Public Function CropSendCommand(ByVal strMode As String, _
+                                    ByVal strInput As String, _
+                                    ByVal intCrop As Integer) As String
+        Dim Pos1, Pos2, strOutput, strWrite As String
+        Dim i, Qyt, Mod_, lenData, startAdd As Integer
+        CropSendCommand = ""
+        strWrite = ""
+        Pos1 = ""
+        Pos2 = ""
+        Pos1 = ""
+        strOutput = ""
+        If strMode = "W" Then
+            strWrite = strInput.Substring(8)
+        End If
+        startAdd = Convert.ToInt32(strInput.Substring(0, 4), 16)
+        lenData = Convert.ToInt32(strInput.Substring(4, 4), 16)
+
+        ' A crop bigger than the whole length becomes one request. A length of 0 makes intCrop 0,
+        ' and the Mod below then throws.
+        If intCrop > lenData Then intCrop = lenData
+        Mod_ = lenData Mod intCrop
+        Qyt = Fix(lenData / intCrop)
+        If Mod_ <> 0 Then
+            Qyt = Qyt + 1
+        End If
+
+        ' Read replies are joined in address order. An empty reply from any chunk makes the whole
+        ' result "Fail".
+        If strMode = "R" Then
+            For i = 1 To Qyt
+                If i = Qyt And Mod_ <> 0 Then
+                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + Hex(Mod_).ToString.PadLeft(4, "0"), -1, -1)
+
+                Else
+                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + Hex(intCrop).ToString.PadLeft(4, "0"), -1, -1)
+                End If
+                If Pos1 = String.Empty Then
+                    Return "Fail"
+                End If
+                strOutput = strOutput + Pos1
+
+            Next
+
+            Return strOutput
+        ElseIf strMode = "W" Then
+            ' Chunks are sent one by one. On a "Fail", the chunks before it are already written to
+            ' the module, and the result is the last chunk's "OK".
+            For i = 1 To Qyt
+                If i = Qyt And Mod_ <> 0 Then
+                    Pos2 = Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + _
+                               Hex(Mod_).ToString.PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, Mod_ * 2)
+                    Pos1 = SendCommand(strMode, Pos2, -1, 3000) 'Write ความยาวของ Data
+
+                Else
+
+                    Pos2 = Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + _
+                               Hex(intCrop).ToString.PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, intCrop * 2)
+                    Pos1 = SendCommand(strMode, Pos2, -1, 3000) 'Write ความยาวของ Data
+                End If
+                If Pos1 <> "OK" Then
+                    Return "Fail"
+                End If
+                strOutput = Pos1
+            Next
+
+            Return strOutput
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Left-pads with "0" to len bytes, i.e. len*2 hex characters. For example, "1F" with len 4
+    ''' becomes "0000001F".
+    ''' </summary>
+    Private Function checkLength(ByVal info As String, ByVal len As Integer) As String
+        len = len * 2
+        While info.Length < len
+            info = info.Insert(0, "0")
+        End While
+        Return info
+    End Function
+
+    ''' <summary>
+    ''' Overwrites txt.Length characters at byte offset start, so the string's length stays the same
+    ''' only when that range already exists.
+    ''' </summary>
+    Private Function editTxt(ByVal info As String, ByVal txt As String, ByVal start As Integer) As String
+
+        start = start * 2
+        info = info.Remove(start, txt.Length)
+        info = info.Insert(start, txt)
+
+        Return info
+    End Function
+
+    ''' <summary>
+    ''' Builds the module's register images as hex strings and writes them: the AI block first, then
+    ''' the zeroed calibration words, then the port settings. Any failure or exception returns
+    ''' False, and blocks already sent stay written.
+    ''' </summary>
+    Private Function SetModAll() As Boolean
+        Try
+            Dim strSetMod As String = String.Empty
+            Dim info As String = String.Empty
+            Dim data1 As String = String.Empty
+            Dim c_startAdd As UInt32
+            Dim c_sendmsgby_addr As String
+
+            With data
+
+                'Push Data Ai to Model
+                With .AiData
+                    ' 128 hex characters give a 64-byte block. Every field below is placed at a
+                    ' byte offset, which editTxt doubles to a character offset.
+                    info = String.Empty
+
+                    While info.Length < 128
+                        info = info.Insert(info.Length, "0")
+                    End While
+
+                    data1 = StrToHex(.AiName, 12)
+                    ' checkLength only pads on the left and never truncates. A value longer than
+                    ' its field would overwrite the start of the next field, so each value must
+                    ' already fit its width.
+                    data1 = checkLength(data1, 12)
+                    info = editTxt(info, data1, 0)
+
+                    data1 = StrToHex(.Unit, 10)
+                    data1 = checkLength(data1, 10)
+                    info = editTxt(info, data1, 12)
+
+                    data1 = BytToHex(.Point)
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 22)
+
+                    data1 = BytToHex(.Type(clsAiData.enmTypeMode.Module_))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 23)
+
+                    data1 = SngToHex(.MaxIn)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 24)
+
+                    data1 = SngToHex(.MinIn)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 28)
+
+                    data1 = SngToHex(.MaxScal)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 32)
+
+                    data1 = SngToHex(.MinScal)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 36)
+
+                    data1 = SngToHex(.Rshunt)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 40)
+
+                    data1 = SngToHex(.Zero)
+                    data1 = checkLength(data1, 4)
+                    ' Zero sits at byte 48, after Span at 44, even though it is written first.
+                    ' Each field goes to a fixed offset, so the order of these steps does not
+                    ' change the result.
+                    info = editTxt(info, data1, 48)
+
+                    data1 = SngToHex(.Span)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 44)
+
+                    data1 = SngToHex(.Bias)
+                    data1 = checkLength(data1, 4)
+                    info = editTxt(info, data1, 52)
+
+
+                    ' CropSendCommand reads the first 8 characters as address and length, so
+                    ' aiscaleReg must supply exactly that header.
+                    info = aiscaleReg() + info
+
+                    If CropSendCommand("W", info, 255) = "Fail" Then
+                        Return False
+                    End If
+
+                    'Cal
+                    info = SngToHex(0)
+                    ' Three zero singles make 12 bytes, which matches the "000C" length. They land
+                    ' at byte 56, just after Bias at 52..55.
+                    info = info + SngToHex(0)
+                    info = info + SngToHex(0)
+                    c_sendmsgby_addr = String.Empty
+                    c_startAdd = 0
+                    c_startAdd = HexSubUInt(data.Ai.StartAddressStr, 0, 2)
+
+
+                    c_sendmsgby_addr = UInt16ToHex(c_startAdd + 56, 4)
+                    info = c_sendmsgby_addr + "000C" + info
+
+                    If CropSendCommand("W", info, 255) = "Fail" Then
+                        Return False
+                    End If
+                End With
+
+                'Push Data Port Config to Model
+                With .PortConfig
+                    ' 12 hex characters hold six one-byte port fields at byte offsets 0 to 5.
+                    info = String.Empty
+
+                    While info.Length < 12
+                        info = info.Insert(info.Length, "0")
+                    End While
+
+                    data1 = BytToHex(.StationNo)
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 0)
+
+                    data1 = BytToHex(CByte(.BaudRate))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 1)
+
+                    data1 = BytToHex(CByte(.DataBit))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 2)
+
+                    data1 = BytToHex(CByte(.Parity))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 3)
+
+                    data1 = BytToHex(CByte(.StopBit))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 4)
+
+                    data1 = BytToHex(CByte(.Protocol))
+                    data1 = checkLength(data1, 1)
+                    info = editTxt(info, data1, 5)
+
+
+                    ' Sent as a single command with no chunking, since the image is only six
+                    ' bytes.
+                    info = portSetting() + info
+
+                    If SendCommand("W", info, -1, 1000) <> "OK" Then
+                        Return False
+                    End If
+                End With
+            End With
+
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' The module counts as written only if writing 55 to address 0000 succeeds and reading that
+    ''' byte back returns "AA".
+    ''' </summary>
+    Private Function WriteModule() As Boolean
+        Dim strInput As String = String.Empty
+
+        If SetModAll() Then
+            strInput = SendCommand("W", "0000000155", -1, 3000)
+            If strInput = "OK" Then
+                strInput = SendCommand("R", "00000001", -1, 3000)
+
+                If strInput = "AA" Then
+
+                    RefreshControl(True, True)
+                    Return True
+                End If
+            End If
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Blocks the caller while still pumping UI messages, so clicks and timers keep running during
+    ''' the wait. Callers disable PnlBase first. The loop ends only when tmrDelayConnect_Tick stores
+    ''' a tmr_t with status False in the Tag.
+    ''' </summary>
+    Public Sub Delay(ByVal intTimeDelay_mS As Integer, Optional ByVal bolDispOn As Boolean = False)
+        Dim tmrtesting As tmr_t
+
+        tmrDelayConnect.Interval = intTimeDelay_mS
+
+        tmrtesting = New tmr_t
+
+        With tmrtesting
+            .status = True
+        End With
+        tmrDelayConnect.Tag = tmrtesting
+        tmrDelayConnect.Enabled = True
+
+
+        If bolDispOn = True Then
+            ' The bar counts whole seconds: 5000 ms gives a Maximum of 5. Starting the counter at
+            ' -1 makes the first display tick show 0.
+            tspb1.Maximum = intTimeDelay_mS / 1000
+            tspb1.Value = 0
+            intTmrDispDelayNow = -1
+            tspb1.Visible = True
+            tmrDispDelay.Enabled = True
+
+        End If
+
+        While CType(tmrDelayConnect.Tag, tmr_t).status = True
+            System.Windows.Forms.Application.DoEvents()
+        End While
+        tmrDispDelay.Enabled = False
+        tspb1.Visible = False
+        tspb1.Value = 0
+    End Sub
+
+    Private Sub tmrDelayConnect_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrDelayConnect.Tick
+        Dim tmrtesting As tmr_t
+
+        tmrtesting = New tmr_t
+
+        With tmrtesting
+            .status = False
+        End With
+
+        tmrDelayConnect.Tag = tmrtesting
+        tmrDelayConnect.Enabled = False
+    End Sub
+
+    Private Sub tsmiAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiAbout.Click
+        Dim frmAbout1 As frmAbout
+        frmAbout1 = New frmAbout
+
+        frmAbout1.version = m_version
+        frmAbout1.create_date = m_date
+        frmAbout1.ShowDialog()
+
+        frmAbout1 = Nothing
+    End Sub
+
+    Private Sub tmrDispDelay_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrDispDelay.Tick
+        intTmrDispDelayNow = intTmrDispDelayNow + 1
+        ' Stops advancing once the count passes the delay in seconds, so Value never exceeds the
+        ' Maximum set in Delay.
+        If intTmrDispDelayNow <= tmrDelayConnect.Interval / 1000 Then
+            tsslblstatus.Text = "AI20 is Rebootting. Please Wait ."
+            tspb1.Value = intTmrDispDelayNow
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' read_all_value runs whenever ReadModuleConfig did not throw, even if it returned False. The
+    ''' panel is re-enabled only if this call disabled it.
+    ''' </summary>
+    Private Sub read_module(ByVal dis As Boolean)
+        Dim bReadError As Boolean = False
+
+        Me.Cursor = Cursors.WaitCursor
+        If dis Then PnlBase.Enabled = False
+
+        SerialSetting.reload()
+        SerialSetting.Refresh()
+
+        Try
+            If ReadModuleConfig() Then
+                RefreshControl(True, True)
+                ShowTssl("Successfully. Load Config Module.")
+            Else
+                RefreshControl(False, True)
+                ShowTssl("Not Successfully. Load Config Module")
+            End If
+
+        Catch ex As Exception
+            ShowTssl("Error! Func ReadModuleToolStripMenuItem_Click : " + ex.Message)
+            bReadError = True
+        End Try
+
+        If Not bReadError Then read_all_value()
+
+        If dis Then PnlBase.Enabled = True
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub btnWrite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbWrite.Click, tsmiWrite.Click
+
+
+        Dim result As DialogResult
+        Dim frmQue As frmQuestion
+        frmQue = New frmQuestion
+
+
+        result = frmQue.ShowDialog()
+        If result = Windows.Forms.DialogResult.Cancel Then Exit Sub
+
+        Cursor = Cursors.WaitCursor
+
+        PnlBase.Enabled = False
+
+        Try
+            Dim info As String = String.Empty
+
+            ' AndAlso keeps the form values from being written to the module when SaveFrmControl
+            ' rejects them.
+            If SaveFrmControl() AndAlso WriteModule() Then
+                info = SendZaldedorCommand("RSTSYS", -1, 3000)
+                ' Index 0 is the serial link. The port is closed before the module restarts and
+                ' reopened after the 5 s wait, with one retry if the first open throws.
+                If frmConnect1.cmbTypCon.SelectedIndex = 0 Then
+
+                    Try
+                        SerialComm1.Close()
+                    Catch ex As Exception When Err.Number = 57
+                        SerialComm1.Close()
+                    Catch ex As Exception
+                        ShowTssl("Error! Sub WriteModuleToolStripMenuItem_Click : " + ex.Message)
+                    End Try
+
+
+                    ShowTssl("AI20 is Rebootting. Please Wait .")
+                    Delay(5000, True)
+
+                    MessageBox.Show("Successfully. Write Module." _
+                                    , "Write Module - " + ProgramName, MessageBoxButtons.OK _
+                                    , MessageBoxIcon.Information)
+                    ShowTssl("Successfully. Write Module.")
+
+                    Try
+                        SerialComm1.Open()
+                    Catch ex As Exception
+                        Try
+                            SerialComm1.Open()
+                        Catch ex2 As Exception
+                            DisplayConON(False)
+                            MessageBox.Show("Can't Open Port. Please Check Connection Cable." _
+                                             , "Error! Open Port" + " - " + ProgramName, MessageBoxButtons.OK _
+                                             , MessageBoxIcon.Error)
+                            ShowTssl("Can't Open Port.")
+                        End Try
+                    End Try
+                    Exit Try
+                Else
+                    ' Only the ASCII protocol can be reconnected with the saved port settings. For
+                    ' other protocols the user is just told to reconnect.
+                    If data.PortConfig.Protocol = PortConfig.enmProtocol.Zaldedor_ASCII Then
+                        tsslblstatus.Text = "AI20 is Rebootting. Please Wait ."
+                        Delay(2000, True)
+
+                        'load profile baud-rate ที่เซฟไว้
+                        saveportCfg.StationNo = data.PortConfig.StationNo
+                        RefreshInitialControl()
+
+                        ' The saved BaudRate and DataBit values are indexes into the connect
+                        ' form's combo items, not raw rates. StopBit is stored zero-based, so 0
+                        ' becomes StopBits.One and 1 becomes StopBits.Two.
+                        SerialComm1.BaudRate = CInt(frmConnect1.cmbBaudRate.Items(saveportCfg.BaudRate))
+                        SerialComm1.DataBits = CInt(frmConnect1.cmbDataBit.Items(saveportCfg.DataBit))
+                        SerialComm1.Parity = CType(saveportCfg.Parity, System.IO.Ports.Parity)
+                        SerialComm1.StopBits = CType(saveportCfg.StopBit + 1, System.IO.Ports.StopBits)
+                        SerialComm1.RtsEnable = True
+
+
+                        MessageBox.Show("Successfully. Write Module." _
+                                            , "Write Module - " + ProgramName, MessageBoxButtons.OK _
+                                            , MessageBoxIcon.Information)
+                        ShowTssl("Successfully. Write Module.")
+                    Else
+                        MessageBox.Show("Successfully. Write Module." + vbNewLine + "This Program Support Zaldedor ASCII Protocol Only." + vbNewLine + "If you want to use this program to connect Module. Please connect by USB." _
+                                            , "Write Module - " + ProgramName, MessageBoxButtons.OK _
+                                            , MessageBoxIcon.Information)
+                        ShowTssl("Successfully. Write Module.")
+                    End If
+                End If
+            Else
+                MessageBox.Show("Not Successfully. Write Module. Please Try Again." _
+                                       , "Write Module - " + ProgramName, MessageBoxButtons.OK _
+                                       , MessageBoxIcon.Exclamation)
+                ShowTssl("Not Successfully. Write Module. Please Try Again.")
+            End If
+
+        Catch ex As Exception
+            ShowTssl("Error! - Sub btnWrite_Click : " & Err.Description)
+
+        Finally
+
+            PnlBase.Enabled = True
+            Me.Cursor = Cursors.Default
+        End Try
+    End Sub
+
+
+    Private Sub tsmiOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If OpenFile() Then
+            RefreshControl(False, False)
+        Else
+            ShowTssl("Not Successful Load File.")
+        End If
+    End Sub
+
+    Private Sub tsmiSave_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If SaveFrmControl() = False Then Exit Sub
+
+            If SaveFile() Then
+
+            Else
+                ShowTssl("Not Successful Save File. Please Try Again.")
+            End If
+
+        Catch ex As Exception
+            ShowTssl("Error!" + ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub tsmiExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiExit.Click
+        ' Calls the closing handler directly with Nothing arguments, so that handler must not use
+        ' sender or e.
+        frmMain_FormClosing(Nothing, Nothing)
+        Application.Exit()
+    End Sub
+
+    Private Sub cmbAiType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        For Each l As Label In lblUnits
+
+            l.Text = data.Ai.Unit
+
+        Next
+
+    End Sub
+
+    Private Sub tsmiViewHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiViewHelp.Click
+
+        Try
+
+            Dim prog As New Process
+            prog.StartInfo.FileName = GetAppPath() + "\Help\" + InitialFileHelp
+            prog.Start()
+
+
+        Catch ex As Exception
+            MessageBox.Show("Can't open Help File.", ProgramName + " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
+
+    End Sub
+
+
+    Private Sub tsbReboot_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbReboot.Click, tsmiReboot.Click
+
+        Cursor = Cursors.WaitCursor
+
+        lblstatus = tsslblstatus
+        PnlBase.Enabled = False
+        Try
+            Dim info As String
+
+            ' The reply is not checked. The module is assumed to be restarting.
+            info = SendZaldedorCommand("RSTSYS", -1, -1)
+
+
+            If frmConnect1.cmbTypCon.SelectedIndex = 0 Then
+
+                Try
+
+                    If SerialComm1.IsOpen Then
+                        SerialComm1.Close()
+                    End If
+                Catch ex As Exception When Err.Number = 57
+                    SerialComm1.Close()
+                Catch ex As Exception
+                    ShowTssl("Error! Sub tsbReboot_Click : " + ex.Message)
+                End Try
+
+                ShowTssl("AI20 is Rebootting. Please Wait .")
+                Delay(5000, True)
+
+                MessageBox.Show("Successfully. Reboot Module." _
+                                , "Reboot Module " + " - " + ProgramName, MessageBoxButtons.OK _
+                                , MessageBoxIcon.Information)
+                ShowTssl("Successfully. Reboot Module.")
+
+                Try
+                    SerialComm1.Open()
+                Catch ex As Exception
+                    Try
+                        SerialComm1.Open()
+                    Catch ex2 As Exception
+                        DisplayConON(False)
+                        MessageBox.Show("Can't Open Port. Please Check Connection Cable." _
+                                        , "Error! Open Port" + " - " + ProgramName, MessageBoxButtons.OK _
+                                        , MessageBoxIcon.Error)
+                        ShowTssl("Can't Open Port.")
+                    End Try
+                End Try
+
+            Else
+
+                ShowTssl("AI20 is Rebootting. Please Wait .")
+                Delay(2000, True)
+
+                MessageBox.Show("Successfully. Reboot Module." _
+                                , "Reboot Module" + " - " + ProgramName, MessageBoxButtons.OK _
+                                , MessageBoxIcon.Information)
+                ShowTssl("Successfully. Reboot Module.")
+
+
+            End If
+
+        Catch ex As Exception
+            ShowTssl("Error! Sub tsbReboot_Click : " + ex.Message)
+
+        Finally
+
+            PnlBase.Enabled = True
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+End Class
