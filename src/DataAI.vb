@@ -314,7 +314,7 @@ Public Class clsAiData
     ''' as 10, _0q40mA (23) as 28. Module mode uses separate code blocks: 0-7, 20-22, 30-32, 40-46
     ''' and 60-62.
     ''' </summary>
-    Public Overridable Property AiType(ByVal Mode As enmTypeMode) As Byte
+    Default Public Overridable Property AiType(ByVal Mode As enmTypeMode) As Byte
         Get
             If Mode = enmTypeMode.Display Then
                 Select Case m_Type

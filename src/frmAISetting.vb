@@ -7,6 +7,10 @@ Public Class frmAISetting
 
     Dim mAiConfig As clsAiData = Nothing  '/This variablue centralize control of calculated comunication between form and hardware system
     '//------------------------------------------------------------------------------
+    Private Sub get_ai_type()
+        ' The list index is the type index; the type is stored only here, on OK.
+        updateAIType(cmbAiType.SelectedIndex)
+    End Sub
     Private Sub get_ai_name()
         aiData.AiName = txtAiName.Text
 
@@ -286,21 +290,12 @@ Public Class frmAISetting
             txtAiMaxScal.Enabled = True
             txtAiName.Enabled = True
         End If
-        ' This records the new type last, and UpdateUI relies on it when the form is refreshed.
-        updateAIType(index)
     End Sub
 
     Private Sub cmbAiType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
 
-
-    Private Sub cmbAiType_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbAiType.Click
-        Dim cb As ComboBox = CType(sender, ComboBox)
-        ' Click can fire before a new item is chosen, so this may store the current index.
-        ' SelectionChangeCommitted then stores the chosen one.
-        updateAIType(cb.SelectedIndex)
-    End Sub
 
     '//-----------------------------------------
     Private Sub nud_change(ByRef nud As NumericUpDown)

@@ -9,6 +9,15 @@ Imports System.Threading
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' What SerialComm1 holds now, or "" at once when it holds nothing: Mono's
+    ''' SerialPort.ReadExisting waits ReadTimeout for data and then throws TimeoutException.
+    ''' </summary>
+    Private Function ReadExisting() As String
+        If SerialComm1.BytesToRead = 0 Then Return String.Empty
+        Return SerialComm1.ReadExisting()
+    End Function
+
     Public Function SendCommand(ByVal strType As String, ByVal strOut As String, Optional ByVal intStation As Int32 = -1, Optional ByVal intTmOut As Integer = -1) As String
         Dim sRet As String = String.Empty
         Dim strEnd As String = String.Empty
@@ -83,7 +92,7 @@ Partial Public Class frmMain
                 strStatus = ""
                 ' Reading before writing discards bytes left from an earlier exchange, so they are
                 ' not taken as part of this reply.
-                sRet = SerialComm1.ReadExisting()
+                sRet = ReadExisting()
                 ' Upper-casing happens after the checksum is appended, so the checksum was
                 ' computed on the caller's original casing.
                 strOut = strOut.ToUpper
@@ -114,7 +123,7 @@ Partial Public Class frmMain
                 ' Application.DoEvents pumps messages. A Windows Forms timer ticks only then, so
                 ' without DoEvents the loop keeps spinning until a chunk ends in CR.
                 Do Until timeOutFlag
-                    sRet = SerialComm1.ReadExisting()
+                    sRet = ReadExisting()
                     sRec += sRet
                     ' The timer runs only while reads come back empty. Each chunk stops it, and
                     ' the next empty read starts a fresh interval, so the timeout measures silence
@@ -259,7 +268,7 @@ Partial Public Class frmMain
                 ShowTssl(strStatus, tmo)
                 Application.DoEvents()
                 Thread.Sleep(1)
-                sRet = SerialComm1.ReadExisting()
+                sRet = ReadExisting()
                 strOut = strOut.ToUpper
                 SerialComm1.Write(strOut + strEnd)
                 If strOut.Length > 100 Then
@@ -281,7 +290,7 @@ Partial Public Class frmMain
                 End If
 
                 Do Until timeOutFlag
-                    sRet = SerialComm1.ReadExisting()
+                    sRet = ReadExisting()
                     sRec += sRet
                     If sRet = "" Then
                         serialTmr.Enabled = True
@@ -406,7 +415,7 @@ Partial Public Class frmMain
                 End If
             End If
             Try
-                sRet = SerialComm1.ReadExisting()
+                sRet = ReadExisting()
                 strOut = strOut.ToUpper
                 strOut = strOut + strEnd
                 SerialComm1.Write(strOut)
@@ -434,7 +443,7 @@ Partial Public Class frmMain
                 End If
 
                 Do Until timeOutFlag
-                    sRet = SerialComm1.ReadExisting()
+                    sRet = ReadExisting()
                     sRec += sRet
                     If sRet = "" Then
                         serialTmr.Enabled = True
@@ -503,7 +512,7 @@ Partial Public Class frmMain
             End If
 
             Try
-                sRet = SerialComm1.ReadExisting()
+                sRet = ReadExisting()
                 cmd = cmd.ToUpper
                 cmd = cmd + strEnd
                 SerialComm1.Write(cmd)
@@ -530,7 +539,7 @@ Partial Public Class frmMain
                 End If
 
                 Do Until timeOutFlag
-                    sRet = SerialComm1.ReadExisting()
+                    sRet = ReadExisting()
                     sRec += sRet
                     If sRet = "" Then
                         serialTmr.Enabled = True

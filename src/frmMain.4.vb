@@ -75,7 +75,7 @@ Partial Public Class frmMain
             Try
                 ' Discards bytes already buffered so a late reply to an earlier command is not
                 ' read as this command's answer.
-                strInput = SerialComm1.ReadExisting
+                strInput = ReadExisting()
                 SerialComm1.Write(strOut & strLastInput)
                 If strOut.Length > 100 Then
                     strInput = strOut.Substring(1, 100)
@@ -105,7 +105,7 @@ Partial Public Class frmMain
                 ' than total reply time. The loop ends when the latest chunk, not the whole
                 ' buffer, ends with CR.
                 Do While (timeOutFlag = False)
-                    strInput = SerialComm1.ReadExisting
+                    strInput = ReadExisting()
                     strReceive = strReceive & strInput
                     If strInput = "" Then
                         serialTmr.Enabled = True
@@ -554,6 +554,8 @@ Partial Public Class frmMain
             ' FileMode.Create truncates any existing file, so a failure midway leaves it
             ' incomplete.
             Dim SW As New StreamWriter(New FileStream(PathInitialFile, FileMode.Create))
+            ' OpenInitialFile splits on CRLF, so lines end in CRLF on every platform.
+            SW.NewLine = ControlChars.CrLf
             Try
                 With saveportCfg
                     ' The extra CrLf after a line plus the CrLf before each header leave three
@@ -623,76 +625,8 @@ Partial Public Class frmMain
                 End If
                 txtReadFull = sr.ReadToEnd()
 
-                ' SaveInitialFile separates sections with three CRLFs and writes no blank line
-                ' inside a section, so sections split on three CRLFs and each yields one block
-                ' when split on two.
-                Dim strTitl As String() = {ControlChars.CrLf & ControlChars.CrLf & ControlChars.CrLf}
-                Dim strMinor As String() = {ControlChars.CrLf & ControlChars.CrLf}
-                Dim strCombine As New Collection
-
-                Dim str1Title As String() = txtReadFull.Split(strTitl, StringSplitOptions.RemoveEmptyEntries)
-
-                If str1Title.Length <> 0 Then
-                    For Each splitTitle As String In str1Title
-                        Dim indexStart As Integer = 0
-                        Dim indexEnd As Integer = 0
-                        Dim indexLen As Integer = 0
-                        indexStart = splitTitle.IndexOf("["c)
-
-                        If indexStart = -1 Then Return False
-                        indexStart += 1
-                        indexEnd = splitTitle.IndexOf("]"c)
-
-                        If indexEnd = -1 Then Return False
-                        indexLen = indexEnd - indexStart
-
-                        Dim title As String = ""
-                        title = splitTitle.Substring(indexStart, indexLen)
-                        Dim majorData As New clsMajorData
-                        majorData.name = title
-                        ' A repeated section name makes Collection.Add throw, which returns False.
-                        strCombine.Add(majorData, title)
-
-                        Dim str2Minor As String() = splitTitle.Split(strMinor, StringSplitOptions.RemoveEmptyEntries)
-                        If str2Minor.Length = 0 Then
-                            Exit For
-
-                        Else
-                            For Each splitMinor As String In str2Minor
-                                Dim indexStartMinor As Integer = 0
-                                Dim indexEndMinor As Integer = 0
-                                Dim indexLenMinor As Integer = 0
-                                indexStartMinor = splitMinor.IndexOf("["c)
-                                If indexStartMinor = -1 Then Exit For
-                                indexStartMinor += 1
-                                indexEndMinor = splitMinor.IndexOf("]"c)
-                                If indexEndMinor = -1 Then Exit For
-                                indexLenMinor = indexEndMinor - indexStartMinor
-
-                                Dim minorName As String = ""
-                                minorName = splitMinor.Substring(indexStartMinor, indexLenMinor)
-
-                                If str2Minor.Length = 1 Then
-                                    ' indexEndMinor + 3 skips "]" and the CRLF after the header,
-                                    ' leaving only the key=value lines.
-                                    majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 3) & _
-                                                         ControlChars.CrLf), minorName)
-                                ElseIf Array.IndexOf(str2Minor, splitMinor) <> 0 Then
-                                    majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 3) & _
-                                    ControlChars.CrLf), minorName)
-                                Else
-                                    If splitMinor.Length - (indexEndMinor + 1) = 0 Then
-                                        majorData.Minor.Add(ControlChars.CrLf, minorName)
-                                    Else
-                                        majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 1) & _
-                                        ControlChars.CrLf), minorName)
-                                    End If
-                                End If
-                            Next
-
-                        End If
-                    Next
-                End If
+                Dim strCombine As Collection = ReadSections(txtReadFull)
+                If strCombine Is Nothing Then Return False
 
                 Dim strClassMinor As String = String.Empty
 
@@ -743,6 +677,86 @@ Partial Public Class frmMain
             Return False
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Splits a settings file's text after its first line into clsMajorData sections keyed by name,
+    ''' each holding its key=value blocks keyed by name. A section with no [name] header gives
+    ''' Nothing.
+    ''' </summary>
+    Private Function ReadSections(ByVal txtReadFull As String) As Collection
+        ' SaveInitialFile separates sections with three CRLFs and writes no blank line
+        ' inside a section, so sections split on three CRLFs and each yields one block
+        ' when split on two.
+        Dim strTitl As String() = {ControlChars.CrLf & ControlChars.CrLf & ControlChars.CrLf}
+        Dim strMinor As String() = {ControlChars.CrLf & ControlChars.CrLf}
+        Dim strCombine As New Collection
+
+        Dim str1Title As String() = txtReadFull.Split(strTitl, StringSplitOptions.RemoveEmptyEntries)
+
+        If str1Title.Length <> 0 Then
+            For Each splitTitle As String In str1Title
+                Dim indexStart As Integer = 0
+                Dim indexEnd As Integer = 0
+                Dim indexLen As Integer = 0
+                indexStart = splitTitle.IndexOf("["c)
+
+                If indexStart = -1 Then Return Nothing
+                indexStart += 1
+                indexEnd = splitTitle.IndexOf("]"c)
+
+                If indexEnd = -1 Then Return Nothing
+                indexLen = indexEnd - indexStart
+
+                Dim title As String = ""
+                title = splitTitle.Substring(indexStart, indexLen)
+                Dim majorData As New clsMajorData
+                majorData.name = title
+                ' A repeated section name makes Collection.Add throw, which the caller returns as
+                ' False.
+                strCombine.Add(majorData, title)
+
+                Dim str2Minor As String() = splitTitle.Split(strMinor, StringSplitOptions.RemoveEmptyEntries)
+                If str2Minor.Length = 0 Then
+                    Exit For
+
+                Else
+                    For Each splitMinor As String In str2Minor
+                        Dim indexStartMinor As Integer = 0
+                        Dim indexEndMinor As Integer = 0
+                        Dim indexLenMinor As Integer = 0
+                        indexStartMinor = splitMinor.IndexOf("["c)
+                        If indexStartMinor = -1 Then Exit For
+                        indexStartMinor += 1
+                        indexEndMinor = splitMinor.IndexOf("]"c)
+                        If indexEndMinor = -1 Then Exit For
+                        indexLenMinor = indexEndMinor - indexStartMinor
+
+                        Dim minorName As String = ""
+                        minorName = splitMinor.Substring(indexStartMinor, indexLenMinor)
+
+                        If str2Minor.Length = 1 Then
+                            ' indexEndMinor + 3 skips "]" and the CRLF after the header,
+                            ' leaving only the key=value lines.
+                            majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 3) & _
+                                                 ControlChars.CrLf), minorName)
+                        ElseIf Array.IndexOf(str2Minor, splitMinor) <> 0 Then
+                            majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 3) & _
+                            ControlChars.CrLf), minorName)
+                        Else
+                            If splitMinor.Length - (indexEndMinor + 1) = 0 Then
+                                majorData.Minor.Add(ControlChars.CrLf, minorName)
+                            Else
+                                majorData.Minor.Add((splitMinor.Substring(indexEndMinor + 1) & _
+                                ControlChars.CrLf), minorName)
+                            End If
+                        End If
+                    Next
+
+                End If
+            Next
+        End If
+        Return strCombine
     End Function
 
     Private Function SaveFrmControl() As Boolean

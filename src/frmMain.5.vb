@@ -76,6 +76,8 @@ Partial Public Class frmMain
             If sfdl1.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 path = New StreamWriter(New FileStream(sfdl1.FileName, FileMode.Create))
+                ' OpenFile splits on CRLF, so lines end in CRLF on every platform.
+                path.NewLine = vbNewLine
 
                 Try
 
@@ -98,14 +100,14 @@ Partial Public Class frmMain
                         path.Write("Protocol=") : path.WriteLine(CInt(.Protocol))
                     End With
 
-                    With data.Ai
+                    With data.AiData
                         path.WriteLine(vbNewLine & "[AiCFG]")
                         path.WriteLine("Number=1")
 
                         path.WriteLine(vbNewLine & "[Ai1]")
                         ' The file stores the type in Direct form, while SetModAll sends the
                         ' Module_ form to the device.
-                        path.Write("Type=") : path.WriteLine(CInt(.Type(clsAiData.enmTypeMode.Direct)))
+                        path.Write("Type=") : path.WriteLine(CInt(.AiType(clsAiData.enmTypeMode.Direct)))
                         path.Write("Name=") : path.WriteLine(EnCodeStr(.AiName))
                         path.Write("Unit=") : path.WriteLine(EnCodeStr(.Unit))
                         path.Write("Point=") : path.WriteLine(CInt(.Point))
@@ -131,6 +133,74 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             ShowTssl("Error! Func SaveFile : " & ex.ToString)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The read side of SaveFile: the port settings and the AI settings of the chosen file go into
+    ''' data and the AI panel. Cancel, a file that is not a ProgramConfig or a value that does not
+    ''' parse returns False and leaves data as it was.
+    ''' </summary>
+    Private Function OpenFile() As Boolean
+        Try
+            ofdl1.Filter = "SC20 ( *.SC20 )|*.SC20"
+            If ofdl1.ShowDialog <> Windows.Forms.DialogResult.OK Then Return False
+
+            Dim txtReadFull As String
+            Dim sr As New StreamReader(New FileStream(ofdl1.FileName, FileMode.Open))
+            Try
+                If sr.ReadLine <> "[ZALDEDOR]" Then Return False
+                txtReadFull = sr.ReadToEnd()
+            Finally
+                sr.Close()
+            End Try
+
+            ' SaveFile leaves PortCFG, AiCFG and Ai1 as blocks of the SystemConfig section.
+            Dim strCombine As Collection = ReadSections(txtReadFull)
+            If strCombine Is Nothing Then Return False
+            If RdMinor(CType(strCombine.Item("Common"), clsMajorData).Minor("Common"), "FileType") <> "ProgramConfig" Then
+                Return False
+            End If
+            Dim sysCfg As clsMajorData = CType(strCombine.Item("SystemConfig"), clsMajorData)
+            Dim strPort As String = sysCfg.Minor("PortCFG")
+            Dim strAi As String = sysCfg.Minor("Ai1")
+
+            Dim tempPortConfig As New PortConfig
+            With tempPortConfig
+                .StationNo = Byte.Parse(RdMinor(strPort, "StationNo"))
+                .BaudRate = CType(Integer.Parse(RdMinor(strPort, "BaudRate")), PortConfig.enmBaudRate)
+                .DataBit = CType(Integer.Parse(RdMinor(strPort, "DataBit")), PortConfig.enmDataLength)
+                .Parity = CType(Integer.Parse(RdMinor(strPort, "Parity")), PortConfig.enmParity)
+                .StopBit = CType(Integer.Parse(RdMinor(strPort, "StopBit")), PortConfig.enmStopBit)
+                .Protocol = CType(Integer.Parse(RdMinor(strPort, "Protocol")), PortConfig.enmProtocol)
+            End With
+            Dim aiType As Byte = Byte.Parse(RdMinor(strAi, "Type"))
+            Dim aiName As String = DeCodeStr(RdMinor(strAi, "Name"))
+            Dim aiUnit As String = DeCodeStr(RdMinor(strAi, "Unit"))
+            Dim aiPoint As Byte = Byte.Parse(RdMinor(strAi, "Point"))
+            Dim maxIn As Single = Single.Parse(RdMinor(strAi, "MaxIn"))
+            Dim minIn As Single = Single.Parse(RdMinor(strAi, "MinIn"))
+            Dim maxScal As Single = Single.Parse(RdMinor(strAi, "MaxScale"))
+            Dim minScal As Single = Single.Parse(RdMinor(strAi, "MinScale"))
+
+            data.PortConfig = tempPortConfig
+            With data.AiData
+                .AiType(clsAiData.enmTypeMode.Direct) = aiType
+                .AiName = aiName
+                .Unit = aiUnit
+                .Point = aiPoint
+                .MaxIn = maxIn
+                .MinIn = minIn
+                .MaxScal = maxScal
+                .MinScal = minScal
+            End With
+            ' The panel's own object is what SaveFrmControl takes for the next Write or Save.
+            ConfigAi.aiData = data.AiData
+            ShowTssl("Successful. Open File complete.")
+            Return True
+        Catch ex As Exception
+            ShowTssl("Error! Func OpenFile : " & ex.Message)
             Return False
         End Try
     End Function
@@ -303,7 +373,7 @@ Partial Public Class frmMain
                     data1 = checkLength(data1, 1)
                     info = editTxt(info, data1, 22)
 
-                    data1 = BytToHex(.Type(clsAiData.enmTypeMode.Module_))
+                    data1 = BytToHex(.AiType(clsAiData.enmTypeMode.Module_))
                     data1 = checkLength(data1, 1)
                     info = editTxt(info, data1, 23)
 
@@ -406,7 +476,7 @@ Partial Public Class frmMain
 
                     ' Sent as a single command with no chunking, since the image is only six
                     ' bytes.
-                    info = portSetting() + info
+                    info = AI20Mdl.portSetting() + info
 
                     If SendCommand("W", info, -1, 1000) <> "OK" Then
                         Return False
@@ -420,6 +490,48 @@ Partial Public Class frmMain
         End Try
     End Function
 
+
+    ''' <summary>
+    ''' The read side of SetModAll: the system block gives the serial number and the port settings,
+    ''' the AI block the AI settings, which are handed to the AI panel. An empty reply returns False
+    ''' and leaves data as it was.
+    ''' </summary>
+    Private Function ReadModuleConfig() As Boolean
+        Dim sysInfo As String = SendCommand("R", sysInfoReg(), -1, -1)
+        If sysInfo = String.Empty Then Return False
+        Dim aiInfo As String = CropSendCommand("R", aiscaleReg(), 255)
+        If aiInfo = String.Empty OrElse aiInfo = "Fail" Then Return False
+
+        data.SerialNumber = HexSubStr(sysInfo, SERIAL_ST, SERIAL_LN)
+        With data.PortConfig
+            .StationNo = HexSubByte(sysInfo, ADDR_ST, ADDR_LN)
+            .BaudRate = HexSubByte(sysInfo, BAUDRATE_ST, BAUDRATE_LN)
+            .DataBit = HexSubByte(sysInfo, DATABIT_ST, DATABIT_LN)
+            .Parity = HexSubByte(sysInfo, PARITYBIT_ST, PARITYBIT_LN)
+            .StopBit = HexSubByte(sysInfo, STOPBIT_ST, STOPBIT_LN)
+            .Protocol = HexSubByte(sysInfo, PROTOCOL_ST, PROTOCOL_LN)
+        End With
+
+        With data.AiData
+            ' The type comes first: setting it on an Ai restores that type's defaults.
+            .AiType(clsAiData.enmTypeMode.Module_) = HexSubByte(aiInfo, AI_TYPE_ST, AI_TYPE_LN)
+            .AiName = HexSubStr(aiInfo, AI_NAME_ST, AI_NAME_LN)
+            .Unit = HexSubStr(aiInfo, AI_UNIT_ST, AI_UNIT_LN)
+            .Point = HexSubByte(aiInfo, AI_POINT_ST, AI_POINT_LN)
+            .MaxIn = HexSubSng(aiInfo, AI_MAXIN_ST, AI_MAXIN_LN)
+            .MinIn = HexSubSng(aiInfo, AI_MININ_ST, AI_MININ_LN)
+            .MaxScal = HexSubSng(aiInfo, AI_MAXOUT_ST, AI_MAXOUT_LN)
+            .MinScal = HexSubSng(aiInfo, AI_MINOUT_ST, AI_MINOUT_LN)
+            .Rshunt = HexSubSng(aiInfo, AI_RT_ST, AI_RT_LN)
+            .Span = HexSubSng(aiInfo, AI_SPAN_ST, AI_SPAN_LN)
+            .Zero = HexSubSng(aiInfo, AI_ZERO_ST, AI_ZERO_LN)
+            .Bias = HexSubSng(aiInfo, AI_BIAS_ST, AI_BIAS_LN)
+        End With
+        ' RefreshControl copies only some fields into the panel, and SaveFrmControl takes the
+        ' panel's object for the next Write.
+        ConfigAi.aiData = data.AiData
+        Return True
+    End Function
 
     ''' <summary>
     ''' The module counts as written only if writing 55 to address 0000 succeeds and reading that
@@ -655,7 +767,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub tsmiOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsmiOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiOpen.Click
         If OpenFile() Then
             RefreshControl(False, False)
         Else
@@ -663,7 +775,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub tsmiSave_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsmiSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSave.Click
         Try
             If SaveFrmControl() = False Then Exit Sub
 

@@ -32,6 +32,8 @@ Partial Class frmMain
         Me.tspb1 = New System.Windows.Forms.ToolStripProgressBar()
         Me.msp1 = New System.Windows.Forms.MenuStrip()
         Me.tsmiFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tsmiOpen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tsmiSave = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiModule = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiRead = New System.Windows.Forms.ToolStripMenuItem()
@@ -331,10 +333,22 @@ Partial Class frmMain
         '
         'tsmiFile
         '
-        Me.tsmiFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiExit})
+        Me.tsmiFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiOpen, Me.tsmiSave, Me.tsmiExit})
         Me.tsmiFile.Name = "tsmiFile"
         Me.tsmiFile.Size = New System.Drawing.Size(37, 20)
         Me.tsmiFile.Text = "&File"
+        '
+        'tsmiOpen
+        '
+        Me.tsmiOpen.Name = "tsmiOpen"
+        Me.tsmiOpen.Size = New System.Drawing.Size(112, 22)
+        Me.tsmiOpen.Text = "&Open..."
+        '
+        'tsmiSave
+        '
+        Me.tsmiSave.Name = "tsmiSave"
+        Me.tsmiSave.Size = New System.Drawing.Size(112, 22)
+        Me.tsmiSave.Text = "&Save..."
         '
         'tsmiExit
         '

@@ -39,6 +39,8 @@ Partial Public Class frmMain
     Friend WithEvents tspb1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents msp1 As System.Windows.Forms.MenuStrip
     Friend WithEvents tsmiFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSave As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiExit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiModule As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiRead As System.Windows.Forms.ToolStripMenuItem
