@@ -5,8 +5,10 @@ Imports System.IO
 Imports Microsoft.Win32
 
 Public NotInheritable Class DeviceRegistry
-    Public Const SerialCommKey As String = "HARDWARE\DEVICEMAP\SERIALCOMM"
-    Public Const UsbKey As String = "SYSTEM\CurrentControlSet\Enum\USB\Vid_0000&Pid_3210"
+    ' Spelt as the program spells them, with doubled backslashes: Mono caches a key under each
+    ' spelling, so in one process only the same spelling sees what the other one writes.
+    Public Const SerialCommKey As String = "HARDWARE\\DEVICEMAP\\SERIALCOMM"
+    Public Const UsbKey As String = "SYSTEM\\CurrentControlSet\\Enum\\USB\\Vid_0000&Pid_3210"
 
     ''' <summary>
     ''' Windows lists a port under SERIALCOMM whether or not any port is attached now, so the key
@@ -26,7 +28,9 @@ Public NotInheritable Class DeviceRegistry
             key.Flush()
         End Using
         If Not usb Then Return
-        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(UsbKey & "\" & deviceName & "\Device Parameters")
+        Using usbDevices As RegistryKey = Registry.LocalMachine.CreateSubKey(UsbKey),
+              device As RegistryKey = usbDevices.CreateSubKey(deviceName),
+              key As RegistryKey = device.CreateSubKey("Device Parameters")
             key.SetValue("PortName", portName)
             key.Flush()
         End Using
@@ -41,7 +45,9 @@ Public NotInheritable Class DeviceRegistry
             key.Flush()
         End Using
         If Not usb Then Return
-        Registry.LocalMachine.DeleteSubKeyTree(UsbKey & "\" & deviceName, False)
+        Using usbDevices As RegistryKey = Registry.LocalMachine.CreateSubKey(UsbKey)
+            usbDevices.DeleteSubKeyTree(deviceName, False)
+        End Using
         If Directory.Exists(Path.Combine(UsbFolder(), deviceName)) Then
             Directory.Delete(Path.Combine(UsbFolder(), deviceName), True)
         End If
@@ -54,6 +60,6 @@ Public NotInheritable Class DeviceRegistry
 
     Private Shared Function UsbFolder() As String
         Dim store As String = If(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "/etc/mono/registry")
-        Return Path.Combine(store, "LocalMachine", UsbKey.ToLowerInvariant().Replace("\"c, "/"c))
+        Return Path.Combine(store, "LocalMachine", UsbKey.ToLowerInvariant().Replace("\\", "/"))
     End Function
 End Class
