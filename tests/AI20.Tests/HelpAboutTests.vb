@@ -1,0 +1,21 @@
+Imports AI20Module
+
+Public Class HelpAboutTests
+    <Fact>
+    Public Sub AboutShowsTheProgramsAndTheModulesVersionAndSerialNumber()
+        Ui.Run(Sub()
+                   Using stub As New ModuleStandIn("COM7", serialNumber:="AB123456", version:="AI20 V2.3")
+                       stub.Start()
+                       Dim main As frmMain = StartProgram()
+                       Assert.True(Connect(main))
+                       Dim shown As String() = Nothing
+                       Answer(Of frmAbout)(Sub(about)
+                                               shown = {about.lblVersion.Text, about.lblProductver.Text, about.lblSerialNum.Text}
+                                               about.OK_Button.PerformClick()
+                                           End Sub)
+                       main.tsmiAbout.PerformClick()
+                       Assert.Equal({"Version : 2.1.0", "Module Version : 2.3", "Serial Number : AB123456"}, shown)
+                   End Using
+               End Sub)
+    End Sub
+End Class
