@@ -685,9 +685,8 @@ Partial Public Class frmMain
     ''' Nothing.
     ''' </summary>
     Private Function ReadSections(ByVal txtReadFull As String) As Collection
-        ' SaveInitialFile separates sections with three CRLFs and writes no blank line
-        ' inside a section, so sections split on three CRLFs and each yields one block
-        ' when split on two.
+        ' SaveInitialFile and SaveFile separate sections with three CRLFs and the blocks
+        ' inside a section with two, so sections split on three CRLFs and blocks on two.
         Dim strTitl As String() = {ControlChars.CrLf & ControlChars.CrLf & ControlChars.CrLf}
         Dim strMinor As String() = {ControlChars.CrLf & ControlChars.CrLf}
         Dim strCombine As New Collection

@@ -13,9 +13,7 @@ Public Class CalibrationTests
     Public Sub StepsRaiseZeroAndSpanInTheModuleAndNoRestoresTheOldValues()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Dim zero, span As Single
                        Dim value As String = Nothing
                        Calibrate(Sub(dialog)
@@ -44,9 +42,7 @@ Public Class CalibrationTests
     Public Sub ValuesTypedWithEnterAreSavedWithYes()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Calibrate(Sub(dialog)
                                      dialog.txtSpan.Text = "-0.5"
                                      Raise(dialog.txtSpan, "OnKeyDown", New KeyEventArgs(Keys.Enter))

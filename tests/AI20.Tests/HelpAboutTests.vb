@@ -5,9 +5,7 @@ Public Class HelpAboutTests
     Public Sub AboutShowsTheProgramsAndTheModulesVersionAndSerialNumber()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7", serialNumber:="AB123456", version:="AI20 V2.3")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Dim shown As String() = Nothing
                        Answer(Of frmAbout)(Sub(about)
                                                shown = {about.lblVersion.Text, about.lblProductver.Text, about.lblSerialNum.Text}

@@ -5,9 +5,7 @@ Public Class ModuleTests
     Public Sub ReadModuleShowsTheModulesSettingsValueAndSerialNumber()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7", serialNumber:="12345678", input:=16)
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        stub.Input = 8
                        stub.Registers(&H11C) = 3
                        stub.PutText(&H20C, "uA", 10)
@@ -26,9 +24,7 @@ Public Class ModuleTests
     Public Sub ValuesBeyondTheInputRangeShowAsOvrAndUdr()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7", input:=25)
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Assert.Equal("OVR", main.ConfigAi.lbl_aiValue.Text)
                        stub.Input = 3
                        main.tsbRead.PerformClick()
@@ -47,9 +43,7 @@ Public Class ModuleTests
                        stub.PutSingle(&H21C, 0)
                        stub.PutSingle(&H22C, -0.25F)
                        stub.PutSingle(&H230, 0.5F)
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        ' Only these change on the screen; type, decimals and calibration stay as read.
                        main.ConfigAi.aiData.AiName = "Tank"
                        main.ConfigAi.aiData.MinScal = 0
@@ -113,9 +107,7 @@ Public Class ModuleTests
     Public Sub RebootRestartsTheModuleAndReopensThePort()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Dim messages As New List(Of String)
                        AnswerMessage("OK", messages)
                        main.tsmiReboot.PerformClick()
@@ -133,9 +125,7 @@ Public Class ModuleTests
     Public Sub AutoReadUpdatesTheValueAndStopUnlocksTheControls()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        main.nudInterval.Value = 0.5D
                        main.BtnAutoRead.PerformClick()
                        Assert.Equal("Stop", main.BtnAutoRead.Text)

@@ -114,6 +114,14 @@ Friend Module Ui
         Return main.tsbCon.Text = "Disconnect"
     End Function
 
+    ''' <summary>Starts the module stand-in and the program, and connects over USB.</summary>
+    Public Function StartConnected(ByVal stub As AI20Module.ModuleStandIn) As frmMain
+        stub.Start()
+        Dim main As frmMain = StartProgram()
+        Assert.True(Connect(main), main.tsslblstatus.Text)
+        Return main
+    End Function
+
     ''' <summary>Communication > Setup: Serial, with the port number and station given.</summary>
     Public Sub SetUpSerial(ByVal main As frmMain, ByVal port As String, ByVal station As String)
         Answer(Of frmConnect)(Sub(setup)

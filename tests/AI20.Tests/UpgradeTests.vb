@@ -5,9 +5,7 @@ Public Class UpgradeTests
     Public Sub AWrongPasswordIsRefusedAndTheRightOneSendsUpgrdAndCloses()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
-                       stub.Start()
-                       Dim main As frmMain = StartProgram()
-                       Assert.True(Connect(main))
+                       Dim main As frmMain = StartConnected(stub)
                        Dim messages As New List(Of String)
                        For Each password As String In {"12345678", "00000000"}
                            Answer(Of frmUpgradePassword)(Sub(dialog)
