@@ -203,10 +203,12 @@ Public Class ConfigAi
 
         ' Update value
         If aiset.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+            aiset.Dispose()
             Exit Sub
         End If
 
         m_AI = aiset.aiData
+        aiset.Dispose()
         ' This title is built from the type text in the data, unlike UpdateUI, which uses AiName
         ' and mType.
         grpAI.Text = m_aiType & m_AI.TypeStr

@@ -21,10 +21,11 @@ Partial Public Class frmMain
 
     Public Sub New()
         ' A "/u=key" argument uninstalls the product through msiexec and ends the process before
-        ' any form is built. "/u" without "=" makes Split return one element, so index (1) throws.
+        ' any form is built. "/u" without "=" names no product and is passed over.
         For Each strTmp As String In Environment.GetCommandLineArgs()
             Select Case strTmp.Split(CChar("="))(0).ToLower
                 Case "/u"
+                    If Not strTmp.Contains("=") Then Exit Select
                     Dim Key As String = strTmp.Split(CChar("="))(1)
                     ' it seems better to use something like this for calling msiexec (that way you don't need to rely on it being in the PATH)
                     Dim sysdir As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
@@ -129,6 +130,7 @@ Partial Public Class frmMain
                     PortUsbAvailable = "Abort by User"
                 End If
                 selectPort.Close()
+                selectPort.Dispose()
                 Return PortUsbAvailable
             End If
         Catch ex As Exception

@@ -162,7 +162,7 @@ Public Class PortSetting
         Me.cmbSetParity.Items.Clear()
         If L = AI20.PortConfig.enmDataLength._7_Bits Then
             For i = 0 To _7bitsParity.Length - 1
-                cmbSetParity.Items.Add(_8bitsParity(i))
+                cmbSetParity.Items.Add(_7bitsParity(i))
             Next
         Else
             For i = 0 To _8bitsParity.Length - 1
@@ -182,11 +182,13 @@ Public Class PortSetting
         ' the item count minus one, or ComboBox throws ArgumentOutOfRangeException. Setting an
         ' index that differs raises SelectedIndexChanged, which writes the value back into mConfig
         ' through the update handlers. Data bits are selected before parity because a change in
-        ' data bits rebuilds the parity list and reselects its first entry.
+        ' data bits rebuilds the parity list and reselects its first entry, which also overwrites
+        ' mConfig.Parity; the parity to select is therefore kept from before.
+        Dim parityIndex As Byte = mConfig.Parity
         Me.cmbSetStation.SelectedIndex = mConfig.StationNo
         Me.cmbSetBaudRate.SelectedIndex = mConfig.BaudRate
         Me.cmbSetDataBit.SelectedIndex = mConfig.DataBit
-        Me.cmbSetParity.SelectedIndex = mConfig.Parity
+        Me.cmbSetParity.SelectedIndex = parityIndex
         Me.cmbSetStopBit.SelectedIndex = mConfig.StopBit
         Me.cmbProtocol.SelectedIndex = mConfig.Protocol
     End Sub
@@ -331,8 +333,9 @@ Public Class PortSetting
         Dim cb As ComboBox = CType(sender, ComboBox)
         Dim i As Integer = 0
         Dim databitText As String = Me.cmbSetDataBit.Text
-        ' Clicking the parity box rebuilds its list from the current data-bit text and resets it
-        ' to the first entry. When the flag is False the list is left untouched.
+        Dim index As Integer = cb.SelectedIndex
+        ' Clicking the parity box rebuilds its list from the current data-bit text and selects
+        ' the same position again. When the flag is False the list is left untouched.
         If (NotSupport7None) Then
             Select Case databitText
                 Case "7"
@@ -340,19 +343,19 @@ Public Class PortSetting
                     For i = 0 To _7bitsParity.Length - 1
                         cmbSetParity.Items.Add(_7bitsParity(i))
                     Next
-                    Me.cmbSetParity.SelectedIndex = 0
+                    Me.cmbSetParity.SelectedIndex = index
                 Case "8"
                     Me.cmbSetParity.Items.Clear()
                     For i = 0 To _8bitsParity.Length - 1
                         cmbSetParity.Items.Add(_8bitsParity(i))
                     Next
-                    Me.cmbSetParity.SelectedIndex = 0
+                    Me.cmbSetParity.SelectedIndex = index
                 Case Else
                     Me.cmbSetParity.Items.Clear()
                     For i = 0 To _8bitsParity.Length - 1
                         cmbSetParity.Items.Add(_8bitsParity(i))
                     Next
-                    Me.cmbSetParity.SelectedIndex = 0
+                    Me.cmbSetParity.SelectedIndex = index
             End Select
         End If
 

@@ -285,7 +285,7 @@ Public Class frmAiCalibrate
         Dim v As Single
         Dim str As String
         '==== read value 
-        v = Single.Parse(txtZero.Text)
+        v = Single.Parse(txtZero.Text, System.Globalization.CultureInfo.InvariantCulture)
         v = v + st
         str = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:0.0000}", v)
         txtZero.Text = str
@@ -324,7 +324,7 @@ Public Class frmAiCalibrate
         Dim v As Single
         Dim str As String
         '==== read value 
-        v = Single.Parse(txtZero.Text)
+        v = Single.Parse(txtZero.Text, System.Globalization.CultureInfo.InvariantCulture)
         v = v - st
         str = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:0.0000}", v)
         txtZero.Text = str
@@ -348,7 +348,8 @@ Public Class frmAiCalibrate
             inc_zero(Convert.ToSingle(nudZero.Value))
             enable_auto_read()
         Catch ex As Exception
-
+            enable_auto_read()
+            MessageBox.Show(ex.Message, "Error")
         End Try
         '
         btn.Enabled = True
@@ -363,14 +364,14 @@ Public Class frmAiCalibrate
         Dim zero As Single
         '-----------
         zero = read(&H230, 4)
-        txtZero.Text = zero.ToString()
+        txtZero.Text = zero.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
     End Sub
     Private Sub update_span_value()
         Dim span As Single
         '-----
         span = read(&H22C, 4)
-        txtSpan.Text = span.ToString()
+        txtSpan.Text = span.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     Private Sub btnDecreZero_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDecreZero.Click
@@ -385,7 +386,8 @@ Public Class frmAiCalibrate
             dec_zero(Convert.ToSingle(nudZero.Value))
             enable_auto_read()
         Catch ex As Exception
-
+            enable_auto_read()
+            MessageBox.Show(ex.Message, "Error")
         End Try
         '
         btn.Enabled = True
@@ -397,7 +399,7 @@ Public Class frmAiCalibrate
         Dim v As Single
         Dim str As String
         '==== read value 
-        v = Single.Parse(txtSpan.Text)
+        v = Single.Parse(txtSpan.Text, System.Globalization.CultureInfo.InvariantCulture)
         v = v + st
         str = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:0.0000}", v)
         txtSpan.Text = str
@@ -407,7 +409,7 @@ Public Class frmAiCalibrate
         Dim v As Single
         Dim str As String
         '==== read value 
-        v = Single.Parse(txtSpan.Text)
+        v = Single.Parse(txtSpan.Text, System.Globalization.CultureInfo.InvariantCulture)
         v = v - st
         str = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0:0.0000}", v)
         txtSpan.Text = str
@@ -425,7 +427,8 @@ Public Class frmAiCalibrate
             inc_span(Convert.ToSingle(nudSpan.Value))
             enable_auto_read()
         Catch ex As Exception
-
+            enable_auto_read()
+            MessageBox.Show(ex.Message, "Error")
         End Try
         '
         btn.Enabled = True
@@ -445,7 +448,8 @@ Public Class frmAiCalibrate
             dec_span(Convert.ToSingle(nudSpan.Value))
             enable_auto_read()
         Catch ex As Exception
-
+            enable_auto_read()
+            MessageBox.Show(ex.Message, "Error")
         End Try
         '
         btn.Enabled = True
@@ -515,8 +519,8 @@ Public Class frmAiCalibrate
         zero = read(&H230, 4)
         span = read(&H22C, 4)
         '
-        txtZero.Text = zero.ToString()
-        txtSpan.Text = span.ToString()
+        txtZero.Text = zero.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        txtSpan.Text = span.ToString(System.Globalization.CultureInfo.InvariantCulture)
         '
         btn.Enabled = True
         btnClose.Select()
@@ -609,8 +613,10 @@ Public Class frmAiCalibrate
         disable_auto_read()
 
         '
-        new_zero = Convert.ToSingle(txtZero.Text)
-        new_span = Convert.ToSingle(txtSpan.Text)
+        ' A box that holds no number, such as an empty one or a lone sign, takes the value the
+        ' module holds.
+        If Not Single.TryParse(txtZero.Text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, new_zero) Then new_zero = read(&H230, 4)
+        If Not Single.TryParse(txtSpan.Text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, new_span) Then new_span = read(&H22C, 4)
         delta_zero = new_zero - m_backup_zero
         delta_span = new_span - m_backup_span
         ' A change of 0.0001 or less in both values counts as unchanged and closes without asking.
@@ -637,9 +643,10 @@ Public Class frmAiCalibrate
                 r = write_zero_span(new_zero, new_span, comp_e._NEW)
                 If r <> 0 Then
                     MessageBox.Show("Cannot write span value to module", "Error", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                Else
+                    m_aiData.Zero = new_zero
+                    m_aiData.Span = new_span
                 End If
-                m_aiData.Zero = new_zero
-                m_aiData.Span = new_span
             End If
         End If
     End Sub
@@ -698,7 +705,7 @@ Public Class frmAiCalibrate
                 MessageBox.Show("Time out error", "Error")
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error")
         End Try
         Me.Enabled = True
     End Sub
@@ -724,7 +731,7 @@ Public Class frmAiCalibrate
                 MessageBox.Show("Time out error", "Error")
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error")
         End Try
         Me.Enabled = True
     End Sub
@@ -742,9 +749,10 @@ Public Class frmAiCalibrate
                 txt.Text = "0"
             End If
             '---
-            v = Single.Parse(txt.Text)
-            'send txt-> ai
-            set_zero(v)
+            If Single.TryParse(txt.Text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, v) Then
+                'send txt-> ai
+                set_zero(v)
+            End If
             enable_auto_read()
             '
         End If
@@ -768,9 +776,10 @@ Public Class frmAiCalibrate
                 txt.Text = "0"
             End If
             ''---
-            v = Single.Parse(txt.Text)
-            ''send txt-> ai
-            set_span(v)
+            If Single.TryParse(txt.Text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, v) Then
+                ''send txt-> ai
+                set_span(v)
+            End If
             enable_auto_read()
             '
         End If

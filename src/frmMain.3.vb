@@ -146,8 +146,9 @@ Partial Public Class frmMain
                     Err.Raise(5000, , "TimeOut Error")
                     strStatus += "Receive(Time Out or Not Response) "
                 Else
-                    ' Drops the trailing CR that ended the loop.
-                    sRec = sRec.Substring(0, sRec.Length - 1)
+                    ' Drops the trailing CR that ended the loop. With intTmOut 0 nothing was read and
+                    ' sRec stays empty.
+                    If sRec.EndsWith(strEnd) Then sRec = sRec.Substring(0, sRec.Length - 1)
                     If (strType = "R") Then
                         If (sRec.IndexOf("REG>", 0) = -1) Then
                             strStatus += "Receive(Data Incorrect) "
@@ -306,7 +307,7 @@ Partial Public Class frmMain
                     Err.Raise(5000, , "TimeOut Error")
                     strStatus += "Receive(Time Out or Not Response) "
                 Else
-                    sRec = sRec.Substring(0, sRec.Length - 1)
+                    If sRec.EndsWith(strEnd) Then sRec = sRec.Substring(0, sRec.Length - 1)
                     If (strType = "R") Then
                         If (sRec.IndexOf("REG>", 0) = -1) Then
                             strStatus += "Receive(Data Incorrect) "
@@ -459,7 +460,7 @@ Partial Public Class frmMain
                     Err.Raise(5000, , "TimeOut Error")
                     strStatus = "Receive(Time Out or Not Response) "
                 Else
-                    sRec = sRec.Substring(0, sRec.Length - 1)
+                    If sRec.EndsWith(strEnd) Then sRec = sRec.Substring(0, sRec.Length - 1)
                     sRet = sRec
                     If sRet.Contains(vbCr) Then
                         sRet = sRet.Remove(sRet.IndexOf(vbCr), 1)
@@ -555,7 +556,7 @@ Partial Public Class frmMain
                     Err.Raise(5000, , "TimeOut Error")
                     strStatus = "Receive(Time Out or Not Response) "
                 Else
-                    sRec = sRec.Substring(0, sRec.Length - 1)
+                    If sRec.EndsWith(strEnd) Then sRec = sRec.Substring(0, sRec.Length - 1)
                     sRet = sRec
                     If sRet.Contains(vbCr) Then
                         sRet = sRet.Remove(sRet.IndexOf(vbCr), 1)

@@ -32,8 +32,8 @@ Partial Public Class frmMain
                 Else
                     If strOut.Substring(0, 1) = "W" Then
                         ' For raw commands the first four characters are left out of the checksum,
-                        ' matching the span the "W" branch covers. An empty strOut throws here;
-                        ' the handler below then returns an empty string.
+                        ' matching the span the "W" branch covers. An empty strOut throws here,
+                        ' before the Try below, so the exception reaches the caller.
                         strOut = "#" & "FF" & strOut & clsFunc.CheckSum(strOut.Substring(4))
                     Else
                         strOut = "#" & "FF" & strOut
@@ -131,8 +131,8 @@ Partial Public Class frmMain
                     tsslblstatus.Text += "Receive(Time Out or Not Response) "
                     Exit Try
                 Else
-                    ' Drops the trailing CR.
-                    strReceive = strReceive.Substring(0, strReceive.Length - 1)
+                    ' Drops the trailing CR; with intTmOut 0 nothing was read.
+                    If strReceive.EndsWith(strLastInput) Then strReceive = strReceive.Substring(0, strReceive.Length - 1)
 
                     If strType = "R" Then
                         ' A read reply must contain "REG>"; what follows the first '>' is data
@@ -474,6 +474,7 @@ Partial Public Class frmMain
             For Each item2 As String In keys
                 frmConnect1.cmbComm.Items.Add(regKey.GetValue(item2).ToString.Substring(3))
             Next
+            regKey.Close()
         Catch ex As Exception
             ShowTssl("Error! Sub showCmbComm : " & ex.Message)
         End Try

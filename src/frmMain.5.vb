@@ -30,8 +30,7 @@ Partial Public Class frmMain
         Try
             msp1.Enabled = False
             tspTool.Enabled = False
-            ReadMonitor()
-            ShowTssl("Read input success.")
+            If ReadMonitor() Then ShowTssl("Read input success.")
 
         Catch ex As Exception
             ShowTssl("Error! " & ex.ToString)

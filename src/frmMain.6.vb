@@ -191,6 +191,7 @@ Partial Public Class frmMain
         ' Zero and span are copied back however the dialog was closed.
         data.AiData.Zero = frmAiCal.zeroval
         data.AiData.Span = frmAiCal.spanval
+        frmAiCal.Dispose()
         If tmrClr.Enabled Then tmrClr.Stop()
         tmrClr.Enabled = False
         tmrClr.Interval = tmr_int
@@ -276,7 +277,7 @@ Partial Public Class frmMain
             fraction_val = sub_str(1)
             If dp > 0 Then
                 If fraction_val.Length > dp Then
-                    fraction_val = fraction_val.Remove(dp + 1)
+                    fraction_val = fraction_val.Remove(dp)
                 Else
                     Do Until fraction_val.Length >= dp
                         fraction_val &= "0"

@@ -292,8 +292,7 @@ Public Class clsFunc
     Public Shared Function HexToStr(ByVal strIn As String) As String
         Dim intCount As Integer
         Dim uintVal As UShort
-        ' The result always begins with this NUL character, even for empty input.
-        Dim strRet As String = vbNullChar
+        Dim strRet As String = ""
 
         '*เนื่องจากว่า ข้อมึลที่ ส่งมาให้เรามี 2 ไบท์ แต่เราต้องการอ่าน 1 ไบท์ จึงต้อง แยกทีละ 2 ไบท์
 
@@ -634,8 +633,9 @@ Public Class clsFunc
         Next
 
         Val = (Not sum) + 1
-        ' The negated sum is written as 32 binary digits, and the last 8 of them are its low byte.
-        retStr = Convert.ToString(Val, 2)
+        ' The negated sum is written as 32 binary digits (a sum of 0 gives "0", padded to 8), and
+        ' the last 8 of them are its low byte.
+        retStr = Convert.ToString(Val, 2).PadLeft(8, "0"c)
         Val = Convert.ToByte(retStr.Substring(retStr.Length - 8), 2)
 
         Return Convert.ToString(Hex(Val)).PadLeft(2, "0")
@@ -743,7 +743,7 @@ Public Class clsFunc
             ReplaceDeCode(strIn, intIdx)
             ' Searching resumes one past the decoded character, so a decoded "%" is not read
             ' again.
-            intIdx = strIn.IndexOfAny(arrChrEnCode, intIdx + 1)
+            intIdx = strIn.IndexOf("%"c, intIdx + 1)
         End While
         Return strIn
 

@@ -13,11 +13,14 @@ Public Class CalibrationTests
     Public Sub StepsRaiseZeroAndSpanInTheModuleAndNoRestoresTheOldValues()
         Ui.Run(Sub()
                    Using stub As New ModuleStandIn("COM7")
+                       ' Where "." groups digits, the dialog still reads its own "0.5000" as a half.
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
                        Dim main As frmMain = StartConnected(stub)
                        Dim zero, span As Single
                        Dim value As String = Nothing
                        Calibrate(Sub(dialog)
-                                     dialog.nudZero.Value = 1
+                                     dialog.nudZero.Value = 0.5D
+                                     dialog.btnIncreZero.PerformClick()
                                      dialog.btnIncreZero.PerformClick()
                                      dialog.nudSpan.Value = 2
                                      dialog.btnIncreSpan.PerformClick()
@@ -52,6 +55,30 @@ Public Class CalibrationTests
                        main.tsmiSetting.PerformClick()
                        Assert.Equal(-0.5F, stub.GetSingle(&H22C))
                        Assert.Equal(-0.5F, main.data.AiData.Span)
+                       Assert.Equal("SVCR", stub.Received.Last(Function(command) Not command.StartsWith("RREG")))
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APartNumberNeitherStopsTheLiveValueNorTheClose()
+        Ui.Run(Sub()
+                   Using stub As New ModuleStandIn("COM7")
+                       Dim main As frmMain = StartConnected(stub)
+                       Dim restarted As Boolean
+                       Calibrate(Sub(dialog)
+                                     dialog.nudZero.Value = 1
+                                     dialog.btnIncreZero.PerformClick()
+                                     dialog.txtZero.Text = "-"
+                                     Raise(dialog.txtZero, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                                     restarted = dialog.tmrValue.Enabled
+                                     AnswerMessage("Yes")
+                                     dialog.btnClose.PerformClick()
+                                 End Sub)
+                       main.tsmiSetting.PerformClick()
+                       Assert.True(restarted)
+                       ' With no number in the box, the close takes the zero the module holds.
+                       Assert.Equal(1.0F, main.data.AiData.Zero)
                        Assert.Equal("SVCR", stub.Received.Last(Function(command) Not command.StartsWith("RREG")))
                    End Using
                End Sub)

@@ -97,8 +97,10 @@ Public Class ModuleTests
                        Assert.Equal({12, 2, 1, 2, 1, 0}, stub.Registers.Skip(&H11C).Take(6).Select(Function(b) CInt(b)))
                        Assert.Equal(12, stub.Station)
                        main.SerialSetting.station = 1
+                       main.SerialSetting.cmbSetDataBit.SelectedIndex = 0
                        main.tsbRead.PerformClick()
                        Assert.Equal(12, main.SerialSetting.station)
+                       Assert.Equal("7 Even", main.SerialSetting.cmbSetDataBit.Text & " " & main.SerialSetting.cmbSetParity.Text)
                    End Using
                End Sub)
     End Sub
