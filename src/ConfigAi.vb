@@ -5,8 +5,8 @@ Public Class ConfigAi
     Private Const _UNIT As String = "Unit"
     Private Const _TYPE As String = "NOT USE"
     Private mType As String = String.Empty
-    Private m_aiType As String = "Analog Type : "
-    Private mGroupName As String = m_aiType
+    Private m_typeCaption As String = "Analog Type : "
+    Private mGroupName As String = m_typeCaption
     Private m_AI As clsAiData = Nothing
 #End Region
 
@@ -211,7 +211,7 @@ Public Class ConfigAi
         aiset.Dispose()
         ' This title is built from the type text in the data, unlike UpdateUI, which uses AiName
         ' and mType.
-        grpAI.Text = m_aiType & m_AI.TypeStr
+        grpAI.Text = m_typeCaption & m_AI.TypeStr
         lbl_unit.Text = m_AI.Unit
         ' The reading shows "---" until AIvalue is next set.
         lbl_aiValue.Text = "---"

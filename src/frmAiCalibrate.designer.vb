@@ -20,7 +20,7 @@ Partial Class frmAiCalibrate
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.ToolStripStatusLabel2 = New System.Windows.Forms.StatusStrip()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabel3 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.txtValue = New System.Windows.Forms.TextBox()
         Me.lblValue = New System.Windows.Forms.Label()
@@ -43,7 +43,7 @@ Partial Class frmAiCalibrate
         Me.Label2 = New System.Windows.Forms.Label()
         Me.nudZero = New System.Windows.Forms.NumericUpDown()
         Me.btnIncreZero = New System.Windows.Forms.Button()
-        Me.ToolStripStatusLabel2.SuspendLayout()
+        Me.StatusStrip1.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox3.SuspendLayout()
         CType(Me.nudSpan, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -51,17 +51,17 @@ Partial Class frmAiCalibrate
         CType(Me.nudZero, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'ToolStripStatusLabel2
+        'StatusStrip1
         '
-        Me.ToolStripStatusLabel2.AutoSize = False
-        Me.ToolStripStatusLabel2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel3})
-        Me.ToolStripStatusLabel2.Location = New System.Drawing.Point(0, 164)
-        Me.ToolStripStatusLabel2.Name = "ToolStripStatusLabel2"
-        Me.ToolStripStatusLabel2.Padding = New System.Windows.Forms.Padding(1, 0, 19, 0)
-        Me.ToolStripStatusLabel2.Size = New System.Drawing.Size(486, 27)
-        Me.ToolStripStatusLabel2.TabIndex = 225
-        Me.ToolStripStatusLabel2.Text = "StatusStrip1"
-        Me.ToolStripStatusLabel2.Visible = False
+        Me.StatusStrip1.AutoSize = False
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel3})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 164)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Padding = New System.Windows.Forms.Padding(1, 0, 19, 0)
+        Me.StatusStrip1.Size = New System.Drawing.Size(486, 27)
+        Me.StatusStrip1.TabIndex = 225
+        Me.StatusStrip1.Text = "StatusStrip1"
+        Me.StatusStrip1.Visible = False
         '
         'ToolStripStatusLabel3
         '
@@ -331,7 +331,7 @@ Partial Class frmAiCalibrate
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(434, 301)
         Me.Controls.Add(Me.GroupBox1)
-        Me.Controls.Add(Me.ToolStripStatusLabel2)
+        Me.Controls.Add(Me.StatusStrip1)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Margin = New System.Windows.Forms.Padding(4)
@@ -341,8 +341,8 @@ Partial Class frmAiCalibrate
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Analog input calibration"
-        Me.ToolStripStatusLabel2.ResumeLayout(False)
-        Me.ToolStripStatusLabel2.PerformLayout()
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
         Me.GroupBox3.ResumeLayout(False)
@@ -354,7 +354,7 @@ Partial Class frmAiCalibrate
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents txtValue As System.Windows.Forms.TextBox
     Friend WithEvents lblValue As System.Windows.Forms.Label

@@ -13,7 +13,7 @@ Public Class frmConnect
             Me.gpbComm.Enabled = False
         End If
     End Sub
-    Private Sub txtCps_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTMOut.KeyPress
+    Private Sub txtTMOut_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTMOut.KeyPress
         Select Case Asc(e.KeyChar)
             Case 46 ' Period allowed
             Case 48 To 57 ' Digits Cases [ 0 To 9 ]

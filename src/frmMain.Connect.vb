@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Private Function Connecting() As Boolean
         Try
             Dim response As String
-            Dim comp_model As Integer
+            Dim versionStart As Integer
             Dim prod_version As Single
             Dim sversion() As String
             Dim version As String
@@ -49,17 +49,17 @@ Partial Public Class frmMain
                 End If
                 response = clsFunc.HexSubStr(response, 0, 16)
                 ' The reply is expected as the model name, then " V", then the version. For "XX
-                ' V2.3", comp_model is 2, the model is "XX" and the version is "2.3". The first "
+                ' V2.3", versionStart is 2, the model is "XX" and the version is "2.3". The first "
                 ' V" in any case splits the two parts.
-                comp_model = response.IndexOf(" V", StringComparison.CurrentCultureIgnoreCase)
-                If comp_model = -1 Then
+                versionStart = response.IndexOf(" V", StringComparison.CurrentCultureIgnoreCase)
+                If versionStart = -1 Then
                     'If Not check the product version and the Layer model
                     'we stop the Connecting process here
                     MessageBox.Show("Can't read product version.", "Error! - " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ClosePort()
                     Exit Function
                 End If
-                If String.Compare(response.Substring(0, comp_model).Trim, DataConfig.Model, True) <> 0 Then
+                If String.Compare(response.Substring(0, versionStart).Trim, DataConfig.Model, True) <> 0 Then
                     ' If Not check the product version and the Layer model
                     'we stop the Connecting process here
                     MessageBox.Show("This module isn't " & DataConfig.Model & ".", "Warning! - " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -67,7 +67,7 @@ Partial Public Class frmMain
                     Exit Function
                 End If
                 ' Skip the two characters of " V" to reach the version digits.
-                version = response.Substring(comp_model + 2).Trim
+                version = response.Substring(versionStart + 2).Trim
                 sversion = version.Split("."c)
                 For Each sv In sversion
                     If Not IsNumeric(sv) Then

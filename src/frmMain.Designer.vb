@@ -27,7 +27,7 @@ Partial Class frmMain
         Me.tsbReboot = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
         Me.tsbCon = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripStatusLabel2 = New System.Windows.Forms.StatusStrip()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.tsslblstatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.tspb1 = New System.Windows.Forms.ToolStripProgressBar()
         Me.msp1 = New System.Windows.Forms.MenuStrip()
@@ -65,7 +65,7 @@ Partial Class frmMain
         Me.GroupBox1.SuspendLayout()
         CType(Me.nudInterval, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tspTool.SuspendLayout()
-        Me.ToolStripStatusLabel2.SuspendLayout()
+        Me.StatusStrip1.SuspendLayout()
         Me.msp1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -73,7 +73,7 @@ Partial Class frmMain
         '
         Me.PnlBase.Controls.Add(Me.tabctrl)
         Me.PnlBase.Controls.Add(Me.tspTool)
-        Me.PnlBase.Controls.Add(Me.ToolStripStatusLabel2)
+        Me.PnlBase.Controls.Add(Me.StatusStrip1)
         Me.PnlBase.Controls.Add(Me.msp1)
         Me.PnlBase.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PnlBase.Location = New System.Drawing.Point(0, 0)
@@ -290,17 +290,17 @@ Partial Class frmMain
         Me.tsbCon.Size = New System.Drawing.Size(72, 22)
         Me.tsbCon.Text = "Connect"
         '
-        'ToolStripStatusLabel2
+        'StatusStrip1
         '
-        Me.ToolStripStatusLabel2.AutoSize = False
-        Me.ToolStripStatusLabel2.BackColor = System.Drawing.SystemColors.Control
-        Me.ToolStripStatusLabel2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslblstatus, Me.tspb1})
-        Me.ToolStripStatusLabel2.Location = New System.Drawing.Point(0, 325)
-        Me.ToolStripStatusLabel2.Name = "ToolStripStatusLabel2"
-        Me.ToolStripStatusLabel2.Size = New System.Drawing.Size(641, 29)
-        Me.ToolStripStatusLabel2.SizingGrip = False
-        Me.ToolStripStatusLabel2.TabIndex = 68
-        Me.ToolStripStatusLabel2.Text = "StatusStrip1"
+        Me.StatusStrip1.AutoSize = False
+        Me.StatusStrip1.BackColor = System.Drawing.SystemColors.Control
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslblstatus, Me.tspb1})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 325)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Size = New System.Drawing.Size(641, 29)
+        Me.StatusStrip1.SizingGrip = False
+        Me.StatusStrip1.TabIndex = 68
+        Me.StatusStrip1.Text = "StatusStrip1"
         '
         'tsslblstatus
         '
@@ -511,8 +511,8 @@ Partial Class frmMain
         CType(Me.nudInterval, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tspTool.ResumeLayout(False)
         Me.tspTool.PerformLayout()
-        Me.ToolStripStatusLabel2.ResumeLayout(False)
-        Me.ToolStripStatusLabel2.PerformLayout()
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
         Me.msp1.ResumeLayout(False)
         Me.msp1.PerformLayout()
         Me.ResumeLayout(False)

@@ -68,52 +68,52 @@ Partial Public Class frmMain
     ''' throws.
     ''' </summary>
     Private Function SaveFile() As Boolean
-        Dim path As StreamWriter
+        Dim SW As StreamWriter
         Try
             sfdl1.Filter = "SC20 ( *.SC20 )|*.SC20"
 
             If sfdl1.ShowDialog = Windows.Forms.DialogResult.OK Then
 
-                path = New StreamWriter(New FileStream(sfdl1.FileName, FileMode.Create))
+                SW = New StreamWriter(New FileStream(sfdl1.FileName, FileMode.Create))
                 ' OpenFile splits on CRLF, so lines end in CRLF on every platform.
-                path.NewLine = vbNewLine
+                SW.NewLine = vbNewLine
 
                 Try
 
                     With data.PortConfig
-                        path.WriteLine("[ZALDEDOR]" & vbNewLine)
+                        SW.WriteLine("[ZALDEDOR]" & vbNewLine)
 
-                        path.WriteLine(vbNewLine & "[Common]")
-                        path.WriteLine("Model=SC20")
-                        path.WriteLine("FileType=ProgramConfig")
-                        path.WriteLine("Version=1.3.0" & vbNewLine)
+                        SW.WriteLine(vbNewLine & "[Common]")
+                        SW.WriteLine("Model=SC20")
+                        SW.WriteLine("FileType=ProgramConfig")
+                        SW.WriteLine("Version=1.3.0" & vbNewLine)
 
 
-                        path.WriteLine(vbNewLine & "[SystemConfig]")
-                        path.WriteLine(vbNewLine & "[PortCFG]")
-                        path.Write("StationNo=") : path.WriteLine(CInt(.StationNo))
-                        path.Write("BaudRate=") : path.WriteLine(CInt(.BaudRate))
-                        path.Write("DataBit=") : path.WriteLine(CInt(.DataBit))
-                        path.Write("Parity=") : path.WriteLine(CInt(.Parity))
-                        path.Write("StopBit=") : path.WriteLine(CInt(.StopBit))
-                        path.Write("Protocol=") : path.WriteLine(CInt(.Protocol))
+                        SW.WriteLine(vbNewLine & "[SystemConfig]")
+                        SW.WriteLine(vbNewLine & "[PortCFG]")
+                        SW.Write("StationNo=") : SW.WriteLine(CInt(.StationNo))
+                        SW.Write("BaudRate=") : SW.WriteLine(CInt(.BaudRate))
+                        SW.Write("DataBit=") : SW.WriteLine(CInt(.DataBit))
+                        SW.Write("Parity=") : SW.WriteLine(CInt(.Parity))
+                        SW.Write("StopBit=") : SW.WriteLine(CInt(.StopBit))
+                        SW.Write("Protocol=") : SW.WriteLine(CInt(.Protocol))
                     End With
 
                     With data.AiData
-                        path.WriteLine(vbNewLine & "[AiCFG]")
-                        path.WriteLine("Number=1")
+                        SW.WriteLine(vbNewLine & "[AiCFG]")
+                        SW.WriteLine("Number=1")
 
-                        path.WriteLine(vbNewLine & "[Ai1]")
+                        SW.WriteLine(vbNewLine & "[Ai1]")
                         ' The file stores the type in Direct form, while SetModAll sends the
                         ' Module_ form to the device.
-                        path.Write("Type=") : path.WriteLine(CInt(.AiType(clsAiData.enmTypeMode.Direct)))
-                        path.Write("Name=") : path.WriteLine(EnCodeStr(.AiName))
-                        path.Write("Unit=") : path.WriteLine(EnCodeStr(.Unit))
-                        path.Write("Point=") : path.WriteLine(CInt(.Point))
-                        path.Write("MaxIn=") : path.WriteLine(.MaxIn)
-                        path.Write("MinIn=") : path.WriteLine(.MinIn)
-                        path.Write("MaxScale=") : path.WriteLine(.MaxScal)
-                        path.Write("MinScale=") : path.WriteLine(.MinScal)
+                        SW.Write("Type=") : SW.WriteLine(CInt(.AiType(clsAiData.enmTypeMode.Direct)))
+                        SW.Write("Name=") : SW.WriteLine(EnCodeStr(.AiName))
+                        SW.Write("Unit=") : SW.WriteLine(EnCodeStr(.Unit))
+                        SW.Write("Point=") : SW.WriteLine(CInt(.Point))
+                        SW.Write("MaxIn=") : SW.WriteLine(.MaxIn)
+                        SW.Write("MinIn=") : SW.WriteLine(.MinIn)
+                        SW.Write("MaxScale=") : SW.WriteLine(.MaxScal)
+                        SW.Write("MinScale=") : SW.WriteLine(.MinScal)
                     End With
 
 
@@ -123,7 +123,7 @@ Partial Public Class frmMain
                     ShowTssl("Error! Func SaveFile : " & ex.ToString)
                     Return False
                 Finally
-                    path.Close()
+                    SW.Close()
                 End Try
             Else
                 ShowTssl("Cancel by user.")
@@ -560,16 +560,16 @@ Partial Public Class frmMain
     ''' a tmr_t with status False in the Tag.
     ''' </summary>
     Public Sub Delay(ByVal intTimeDelay_mS As Integer, Optional ByVal bolDispOn As Boolean = False)
-        Dim tmrtesting As tmr_t
+        Dim tmrState As tmr_t
 
         tmrDelayConnect.Interval = intTimeDelay_mS
 
-        tmrtesting = New tmr_t
+        tmrState = New tmr_t
 
-        With tmrtesting
+        With tmrState
             .status = True
         End With
-        tmrDelayConnect.Tag = tmrtesting
+        tmrDelayConnect.Tag = tmrState
         tmrDelayConnect.Enabled = True
 
 
@@ -593,15 +593,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tmrDelayConnect_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrDelayConnect.Tick
-        Dim tmrtesting As tmr_t
+        Dim tmrState As tmr_t
 
-        tmrtesting = New tmr_t
+        tmrState = New tmr_t
 
-        With tmrtesting
+        With tmrState
             .status = False
         End With
 
-        tmrDelayConnect.Tag = tmrtesting
+        tmrDelayConnect.Tag = tmrState
         tmrDelayConnect.Enabled = False
     End Sub
 

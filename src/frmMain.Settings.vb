@@ -229,7 +229,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Public Function OpenPortToScanComm(ByVal intBaudRate As Integer, ByVal portDapaSp As PortConfig) As Boolean
+    Public Function OpenPortToScanComm(ByVal intBaudRate As Integer, ByVal portCfg As PortConfig) As Boolean
 
         Try
             ' Port settings are applied before Open, so any open port is closed first.
@@ -242,21 +242,21 @@ Partial Public Class frmMain
             End Try
             ' cmbComm lists bare port numbers, so "COM" is added back; Byte.Parse limits the
             ' number to 0 to 255.
-            portDapaSp.Comm = Byte.Parse(frmConnect1.cmbComm.Text)
-            SerialComm1.PortName = "COM" & portDapaSp.Comm.ToString
-            portDapaSp.TMOut = CType(frmConnect1.txtTMOut.Text, Double)
+            portCfg.Comm = Byte.Parse(frmConnect1.cmbComm.Text)
+            SerialComm1.PortName = "COM" & portCfg.Comm.ToString
+            portCfg.TMOut = CType(frmConnect1.txtTMOut.Text, Double)
             ' Seconds become milliseconds, e.g. 2.5 gives 2500; above 65535 ms Convert.ToUInt16
             ' throws and the function returns False.
-            serialTmr.Interval = Convert.ToUInt16(Convert.ToInt32(portDapaSp.TMOut * 1000))
+            serialTmr.Interval = Convert.ToUInt16(Convert.ToInt32(portCfg.TMOut * 1000))
             SerialComm1.BaudRate = intBaudRate
             ' DataBit holds a list index, not a bit count; the bit count comes from the item text.
-            SerialComm1.DataBits = CInt(frmConnect1.cmbDataBit.Items(portDapaSp.DataBit))
+            SerialComm1.DataBits = CInt(frmConnect1.cmbDataBit.Items(portCfg.DataBit))
             ' Parity is passed by numeric value, so enmParity has to follow the order of
             ' IO.Ports.Parity.
-            SerialComm1.Parity = portDapaSp.Parity
+            SerialComm1.Parity = portCfg.Parity
             ' StopBits counts from None = 0, so index 0 maps to One, 1 to Two and 2 to
             ' OnePointFive.
-            SerialComm1.StopBits = CInt(portDapaSp.StopBit) + 1
+            SerialComm1.StopBits = CInt(portCfg.StopBit) + 1
             SerialComm1.Handshake = IO.Ports.Handshake.None
             SerialComm1.Open()
             OpenPortToScanComm = True
@@ -481,7 +481,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serialTmr.Tick
+    Private Sub serialTmr_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serialTmr.Tick
         Dim time As Timer = CType(sender, Timer)
         ' Stops itself so it fires once per wait; timeOutFlag ends the read loop in
         ' SendCommandCal.

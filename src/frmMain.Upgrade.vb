@@ -45,7 +45,7 @@ Partial Public Class frmMain
         read_module(True)
     End Sub
     Private Sub tsmiUpgrade_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiUpgrade.Click
-        Dim port As String
+        Dim response As String
         Dim frm As New frmUpgradePassword
         Dim ret As DialogResult
 
@@ -55,8 +55,8 @@ Partial Public Class frmMain
                 MessageBox.Show("Incorrect password.", "Error", MessageBoxButtons.OK)
                 Exit Sub
             End If
-            port = SendZaldedorCommand("UPGRD", -1, 3000)
-            If Not port.Contains("OK") Then
+            response = SendZaldedorCommand("UPGRD", -1, 3000)
+            If Not response.Contains("OK") Then
                 MessageBox.Show("Command Error.", "Error", MessageBoxButtons.OK)
                 Exit Sub
             End If

@@ -70,12 +70,12 @@ Partial Public Class frmMain
             ' If the key is missing, regKey is Nothing and the outer catch returns "Can't Open
             ' Port".
             For Each keyName As String In regKey.GetSubKeyNames()
-                Dim androidSerialNumberIndex As Integer = keyName.IndexOf("-"c)
-                If androidSerialNumberIndex <> -1 Then
-                    Dim androidTypeId As String = keyName.Substring(0, androidSerialNumberIndex)
+                Dim serialNumberIndex As Integer = keyName.IndexOf("-"c)
+                If serialNumberIndex <> -1 Then
+                    Dim modelName As String = keyName.Substring(0, serialNumberIndex)
                     ' Only subkeys whose text before the first '-' equals DataConfig.Model are
                     ' candidates.
-                    If androidTypeId = DataConfig.Model Then
+                    If modelName = DataConfig.Model Then
                         Mkeys.Add(keyName)
                     End If
                 End If

@@ -34,7 +34,7 @@ Partial Public Class frmMain
     Friend WithEvents tsbReboot As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tsbCon As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents tsslblstatus As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tspb1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents msp1 As System.Windows.Forms.MenuStrip
