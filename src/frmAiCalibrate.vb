@@ -141,7 +141,6 @@ Public Class frmAiCalibrate
         '----------------------------
         '----------------------------
         Dim addr As UInt32
-        Dim Reply As String = String.Empty
         Dim strBuff As String
         Dim strLen As String
         Dim rep_data As String = String.Empty
@@ -500,12 +499,9 @@ Public Class frmAiCalibrate
         End If
     End Sub
     Private Sub btnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim base_addr As UInt32
-        Dim len As UInt32
         Dim v As Single
         Dim zero As Single
         Dim span As Single
-        Dim Reply As String = String.Empty
         Dim btn As Button
         '----------------
         btn = sender

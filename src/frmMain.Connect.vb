@@ -16,7 +16,6 @@ Partial Public Class frmMain
             Dim sversion() As String
             Dim version As String
             Dim sv As String
-            Dim config_mdl, fVer As Boolean
             Me.Cursor = Cursors.WaitCursor
             PnlBase.Enabled = False
             If tsbCon.Text = "Connect" Then
@@ -90,7 +89,7 @@ Partial Public Class frmMain
                         DataConfig.ModuleVersion = prod_version
                         ' The connection is reported as successful whatever ReadModuleConfig
                         ' returns.
-                        config_mdl = ReadModuleConfig()
+                        ReadModuleConfig()
                         RefreshControl(True, True)
                         DisplayConON(True)
                         DataConfig.DataBitEn = True
@@ -98,7 +97,7 @@ Partial Public Class frmMain
                     Else
                         SerialSetting.NotSupport7None = True
                         DataConfig.ModuleVersion = prod_version
-                        fVer = ReadModuleConfig()
+                        ReadModuleConfig()
                         RefreshControl(True, True)
                         DisplayConON(True)
                         DataConfig.DataBitEn = False

@@ -269,10 +269,10 @@ Partial Public Class frmMain
         If strMode = "R" Then
             For i = 1 To Qyt
                 If i = Qyt And Mod_ <> 0 Then
-                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + Hex(Mod_).ToString.PadLeft(4, "0"), -1, -1)
+                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).PadLeft(4, "0") + Hex(Mod_).PadLeft(4, "0"), -1, -1)
 
                 Else
-                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + Hex(intCrop).ToString.PadLeft(4, "0"), -1, -1)
+                    Pos1 = SendCommand(strMode, Hex(startAdd + intCrop * (i - 1)).PadLeft(4, "0") + Hex(intCrop).PadLeft(4, "0"), -1, -1)
                 End If
                 If Pos1 = String.Empty Then
                     Return "Fail"
@@ -287,14 +287,14 @@ Partial Public Class frmMain
             ' the module, and the result is the last chunk's "OK".
             For i = 1 To Qyt
                 If i = Qyt And Mod_ <> 0 Then
-                    Pos2 = Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + _
-                               Hex(Mod_).ToString.PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, Mod_ * 2)
+                    Pos2 = Hex(startAdd + intCrop * (i - 1)).PadLeft(4, "0") + _
+                               Hex(Mod_).PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, Mod_ * 2)
                     Pos1 = SendCommand(strMode, Pos2, -1, 3000) 'Write ความยาวของ Data
 
                 Else
 
-                    Pos2 = Hex(startAdd + intCrop * (i - 1)).ToString.PadLeft(4, "0") + _
-                               Hex(intCrop).ToString.PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, intCrop * 2)
+                    Pos2 = Hex(startAdd + intCrop * (i - 1)).PadLeft(4, "0") + _
+                               Hex(intCrop).PadLeft(4, "0") + strWrite.Substring((i - 1) * intCrop * 2, intCrop * 2)
                     Pos1 = SendCommand(strMode, Pos2, -1, 3000) 'Write ความยาวของ Data
                 End If
                 If Pos1 <> "OK" Then
@@ -675,12 +675,10 @@ Partial Public Class frmMain
         PnlBase.Enabled = False
 
         Try
-            Dim info As String = String.Empty
-
             ' AndAlso keeps the form values from being written to the module when SaveFrmControl
             ' rejects them.
             If SaveFrmControl() AndAlso WriteModule() Then
-                info = SendZaldedorCommand("RSTSYS", -1, 3000)
+                SendZaldedorCommand("RSTSYS", -1, 3000)
                 ' Index 0 is the serial link. The port is closed before the module restarts and
                 ' reopened after the 5 s wait, with one retry if the first open throws.
                 If frmConnect1.cmbTypCon.SelectedIndex = 0 Then
@@ -830,10 +828,8 @@ Partial Public Class frmMain
         lblstatus = tsslblstatus
         PnlBase.Enabled = False
         Try
-            Dim info As String
-
             ' The reply is not checked. The module is assumed to be restarting.
-            info = SendZaldedorCommand("RSTSYS", -1, -1)
+            SendZaldedorCommand("RSTSYS", -1, -1)
 
 
             If frmConnect1.cmbTypCon.SelectedIndex = 0 Then

@@ -54,26 +54,26 @@ Partial Public Class frmMain
                             ' The station goes out as at least two hex digits: 10 becomes "0A" and
                             ' 255 becomes "FF". Values above 255 give three digits and are not
                             ' cut.
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "RREG" & strOut
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "RREG" & strOut
                         ElseIf strType = "W" Then
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
                         Else
                             If strOut.Substring(0, 1) = "W" Then
-                                strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                                strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
                             Else
-                                strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & strOut
+                                strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & strOut
                             End If
                         End If
                     Else
                         If strType = "R" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "RREG" & strOut
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "RREG" & strOut
                         ElseIf strType = "W" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
                         Else
                             If strOut.Substring(0, 1) = "W" Then
-                                strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                                strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
                             Else
-                                strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & strOut
+                                strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & strOut
                             End If
                         End If
 
@@ -235,26 +235,26 @@ Partial Public Class frmMain
                 ElseIf frmConnect1.cmbTypCon.SelectedIndex = 1 Then
                     If intStation <> -1 Then
                         If strType = "R" Then
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "RREG" & strOut
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "RREG" & strOut
                         ElseIf strType = "W" Then
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
                         Else
                             If strOut.Substring(0, 1) = "W" Then
-                                strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                                strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
                             Else
-                                strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & strOut
+                                strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & strOut
                             End If
                         End If
                     Else
                         If strType = "R" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "RREG" & strOut
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "RREG" & strOut
                         ElseIf strType = "W" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "WREG" & strOut & clsFunc.CheckSum(strOut)
                         Else
                             If strOut.Substring(0, 1) = "W" Then
-                                strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                                strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & strOut & clsFunc.CheckSum(strOut.Substring(4))
                             Else
-                                strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & strOut
+                                strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & strOut
                             End If
                         End If
 
@@ -390,26 +390,26 @@ Partial Public Class frmMain
             ElseIf frmConnect1.cmbTypCon.SelectedIndex = 1 Then
                 If intStation <> -1 Then
                     If strType = "R" Then
-                        strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "R" & cmd & strOut
+                        strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "R" & cmd & strOut
                     ElseIf strType = "W" Then
-                        strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & "W" & cmd & strOut
+                        strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & "W" & cmd & strOut
                     Else
                         If strOut.Substring(0, 1) = "W" Then
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & cmd & strOut
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & cmd & strOut
                         Else
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & cmd & strOut
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0"c) & cmd & strOut
                         End If
                     End If
                 Else
                     If strType = "R" Then
-                        strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "R" & cmd & strOut
+                        strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "R" & cmd & strOut
                     ElseIf strType = "W" Then
-                        strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & "W" & cmd & strOut
+                        strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & "W" & cmd & strOut
                     Else
                         If strOut.Substring(0, 1) = "W" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & cmd & strOut
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & cmd & strOut
                         Else
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & cmd & strOut
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & cmd & strOut
                         End If
                     End If
 
@@ -506,9 +506,9 @@ Partial Public Class frmMain
                 cmd = "#FF" + cmd
             ElseIf frmConnect1.cmbTypCon.SelectedIndex = 1 Then
                 If intStation <> -1 Then
-                    cmd = "#" & Hex(intStation).ToString.PadLeft(2, "0"c) & cmd
+                    cmd = "#" & Hex(intStation).PadLeft(2, "0"c) & cmd
                 Else
-                    cmd = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0"c) & cmd
+                    cmd = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0"c) & cmd
                 End If
             End If
 

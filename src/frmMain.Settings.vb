@@ -44,27 +44,27 @@ Partial Public Class frmMain
                     If strType = "R" Then
                         ' The station goes out as uppercase hex padded to two digits, e.g. station
                         ' 10 gives "#0ARREG...".
-                        strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0") & "RREG" & strOut
+                        strOut = "#" & Hex(intStation).PadLeft(2, "0") & "RREG" & strOut
                     ElseIf strType = "W" Then
-                        strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0") & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                        strOut = "#" & Hex(intStation).PadLeft(2, "0") & "WREG" & strOut & clsFunc.CheckSum(strOut)
                     Else
                         If strOut.Substring(0, 1) = "W" Then
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0") & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0") & strOut & clsFunc.CheckSum(strOut.Substring(4))
                         Else
-                            strOut = "#" & Hex(intStation).ToString.PadLeft(2, "0") & strOut
+                            strOut = "#" & Hex(intStation).PadLeft(2, "0") & strOut
                         End If
 
                     End If
                 Else
                     If strType = "R" Then
-                        strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0") & "RREG" & strOut
+                        strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0") & "RREG" & strOut
                     ElseIf strType = "W" Then
-                        strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0") & "WREG" & strOut & clsFunc.CheckSum(strOut)
+                        strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0") & "WREG" & strOut & clsFunc.CheckSum(strOut)
                     Else
                         If strOut.Substring(0, 1) = "W" Then
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0") & strOut & clsFunc.CheckSum(strOut.Substring(4))
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0") & strOut & clsFunc.CheckSum(strOut.Substring(4))
                         Else
-                            strOut = "#" & Hex(saveportCfg.StationNo).ToString.PadLeft(2, "0") & strOut
+                            strOut = "#" & Hex(saveportCfg.StationNo).PadLeft(2, "0") & strOut
                         End If
                     End If
 

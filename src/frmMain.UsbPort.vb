@@ -316,7 +316,7 @@ Partial Public Class frmMain
         Dim strBin As String = Convert.ToString(byTmp, 2).PadLeft(8, "0"c)
         byTmp = Convert.ToByte(strBin.Substring(strBin.Length - 8), 2)
         ' Hex gives uppercase digits. Padding keeps values below 10h as two characters, e.g. "0A".
-        Return Convert.ToString(CStr(Hex(byTmp))).PadLeft(2, CChar("0"))
+        Return Hex(byTmp).PadLeft(2, "0"c)
     End Function
 
 End Class

@@ -402,7 +402,7 @@ Public Class clsFunc
         ReDim rawBytes(2)
         i = 0
         j = 0
-        For i = 0 To CInt(hexString.Length - 1) Step 2
+        For i = 0 To hexString.Length - 1 Step 2
             rawBytes(j) = Byte.Parse(hexString(i) & hexString(i + 1), System.Globalization.NumberStyles.HexNumber)
             j += 1
         Next i
@@ -441,7 +441,7 @@ Public Class clsFunc
         ReDim rawBytes(1)
         i = 0
         j = 0
-        For i = 0 To CInt(hexString.Length - 1) Step 2
+        For i = 0 To hexString.Length - 1 Step 2
             rawBytes(j) = Byte.Parse(hexString(i) & hexString(i + 1), System.Globalization.NumberStyles.HexNumber)
             j += 1
         Next i
@@ -478,7 +478,7 @@ Public Class clsFunc
         ReDim rawBytes(9)
         i = 0
         j = 0
-        For i = 0 To CInt(hexString.Length - 1) Step 2
+        For i = 0 To hexString.Length - 1 Step 2
             rawBytes(j) = Byte.Parse(hexString(i) & hexString(i + 1), System.Globalization.NumberStyles.HexNumber)
             j += 1
         Next i
@@ -505,7 +505,7 @@ Public Class clsFunc
         ReDim rawBytes(2)
         i = 0
         j = 0
-        For i = 0 To CInt(hexString.Length - 1) Step 2
+        For i = 0 To hexString.Length - 1 Step 2
             rawBytes(j) = Byte.Parse(hexString(i) & hexString(i + 1), System.Globalization.NumberStyles.HexNumber)
             j += 1
         Next i
@@ -575,7 +575,7 @@ Public Class clsFunc
             'Also the "bytes/octets" matter, they have 2 hex values each. 00101100 = 2C, need 2 HEX to represent
             i = 0
             j = 0
-            For i = 0 To CInt(hexString.Length - 1) Step 2
+            For i = 0 To hexString.Length - 1 Step 2
                 rawBytes(j) = Byte.Parse(hexString(i) & hexString(i + 1), System.Globalization.NumberStyles.HexNumber)
                 j += 1
             Next i
@@ -638,7 +638,7 @@ Public Class clsFunc
         retStr = Convert.ToString(Val, 2).PadLeft(8, "0"c)
         Val = Convert.ToByte(retStr.Substring(retStr.Length - 8), 2)
 
-        Return Convert.ToString(Hex(Val)).PadLeft(2, "0")
+        Return Hex(Val).PadLeft(2, "0")
     End Function
 
 
