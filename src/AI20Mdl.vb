@@ -236,8 +236,8 @@ Module AI20Mdl
     Public Function count_limit_reg() As String
         Dim bf As String = String.Empty
         Dim sr1 As String = Convert.ToString(16, 16)
-        ' 1408 is COUNTER_BASE itself, where the limits start at offset 0. This gives "05800010".
-        Dim sr2 As String = Convert.ToString(1408L, 16)
+        ' The limits start at offset 0 of the counter block. This gives "05800010".
+        Dim sr2 As String = Convert.ToString(COUNTER_BASE, 16)
         sr1 = nLen(sr1, 4S)
         sr2 = nLen(sr2, 4S)
         bf = sr2 & sr1

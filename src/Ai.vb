@@ -9,10 +9,7 @@ Public Class Ai : Inherits clsAiData
 #End Region
 
 #Region " Define Variable"
-    ''' <summary>
-    ''' The default matches AI_SCLINFO_BASE (&amp;H200) in AI20Mdl.
-    ''' </summary>
-    Private m_StartAddress As UShort = &H0200
+    Private m_StartAddress As UShort = AI_SCLINFO_BASE
     Private m_pointOld As Byte = 0
     Private m_StartValueAddress As UInt16 = &H100
 #End Region

@@ -145,7 +145,7 @@ Public Class frmAiCalibrate
         Dim strLen As String
         Dim rep_data As String = String.Empty
         '-----------------------------
-        addr = &HF00
+        addr = AIVAL_BASE
         strBuff = convert_len(addr, 4)
         strLen = convert_len(4, 4)
         strBuff += strLen
@@ -509,7 +509,7 @@ Public Class frmAiCalibrate
         btn.Focus()
         btn.Enabled = False
         '
-        v = read(&HF00, 4)
+        v = read(AIVAL_BASE, 4)
         update_ai_val(v)
         ' re_read zero,span
         zero = read(&H230, 4)
@@ -694,7 +694,7 @@ Public Class frmAiCalibrate
             strBuff = frmMain.SendCommand("W", str, -1, 5000)
             If strBuff.Contains("OK") Then
                 'update value to user ai value
-                v = read(&HF00, 4)
+                v = read(AIVAL_BASE, 4)
                 update_ai_val(v)
             Else
                 ' Any reply without "OK" is reported this way, not only a timeout.
@@ -721,7 +721,7 @@ Public Class frmAiCalibrate
             strBuff = frmMain.SendCommand("W", str, -1, 5000)
             If strBuff.Contains("OK") Then
                 'update value to user ai value
-                v = read(&HF00, 4)
+                v = read(AIVAL_BASE, 4)
                 update_ai_val(v)
             Else
                 MessageBox.Show("Time out error", "Error")
@@ -800,7 +800,7 @@ Public Class frmAiCalibrate
         ' m_ready is False only while the read is in flight. disable_auto_read and
         ' enable_auto_read wait on this flag.
         m_ready = False
-        Dim aiv As Single = read(&HF00, 4)
+        Dim aiv As Single = read(AIVAL_BASE, 4)
         update_ai_val(aiv)
         m_ready = True
         tmr.Interval = 1000

@@ -357,59 +357,59 @@ Partial Public Class frmMain
                         info = info.Insert(info.Length, "0")
                     End While
 
-                    data1 = StrToHex(.AiName, 12)
+                    data1 = StrToHex(.AiName, AI_NAME_LN)
                     ' checkLength only pads on the left and never truncates. A value longer than
                     ' its field would overwrite the start of the next field, so each value must
                     ' already fit its width.
-                    data1 = checkLength(data1, 12)
-                    info = editTxt(info, data1, 0)
+                    data1 = checkLength(data1, AI_NAME_LN)
+                    info = editTxt(info, data1, AI_NAME_ST)
 
-                    data1 = StrToHex(.Unit, 10)
-                    data1 = checkLength(data1, 10)
-                    info = editTxt(info, data1, 12)
+                    data1 = StrToHex(.Unit, AI_UNIT_LN)
+                    data1 = checkLength(data1, AI_UNIT_LN)
+                    info = editTxt(info, data1, AI_UNIT_ST)
 
                     data1 = BytToHex(.Point)
-                    data1 = checkLength(data1, 1)
-                    info = editTxt(info, data1, 22)
+                    data1 = checkLength(data1, AI_POINT_LN)
+                    info = editTxt(info, data1, AI_POINT_ST)
 
                     data1 = BytToHex(.AiType(clsAiData.enmTypeMode.Module_))
-                    data1 = checkLength(data1, 1)
-                    info = editTxt(info, data1, 23)
+                    data1 = checkLength(data1, AI_TYPE_LN)
+                    info = editTxt(info, data1, AI_TYPE_ST)
 
                     data1 = SngToHex(.MaxIn)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 24)
+                    data1 = checkLength(data1, AI_MAXIN_LN)
+                    info = editTxt(info, data1, AI_MAXIN_ST)
 
                     data1 = SngToHex(.MinIn)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 28)
+                    data1 = checkLength(data1, AI_MININ_LN)
+                    info = editTxt(info, data1, AI_MININ_ST)
 
                     data1 = SngToHex(.MaxScal)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 32)
+                    data1 = checkLength(data1, AI_MAXOUT_LN)
+                    info = editTxt(info, data1, AI_MAXOUT_ST)
 
                     data1 = SngToHex(.MinScal)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 36)
+                    data1 = checkLength(data1, AI_MINOUT_LN)
+                    info = editTxt(info, data1, AI_MINOUT_ST)
 
                     data1 = SngToHex(.Rshunt)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 40)
+                    data1 = checkLength(data1, AI_RT_LN)
+                    info = editTxt(info, data1, AI_RT_ST)
 
                     data1 = SngToHex(.Zero)
-                    data1 = checkLength(data1, 4)
+                    data1 = checkLength(data1, AI_ZERO_LN)
                     ' Zero sits at byte 48, after Span at 44, even though it is written first.
                     ' Each field goes to a fixed offset, so the order of these steps does not
                     ' change the result.
-                    info = editTxt(info, data1, 48)
+                    info = editTxt(info, data1, AI_ZERO_ST)
 
                     data1 = SngToHex(.Span)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 44)
+                    data1 = checkLength(data1, AI_SPAN_LN)
+                    info = editTxt(info, data1, AI_SPAN_ST)
 
                     data1 = SngToHex(.Bias)
-                    data1 = checkLength(data1, 4)
-                    info = editTxt(info, data1, 52)
+                    data1 = checkLength(data1, AI_BIAS_LN)
+                    info = editTxt(info, data1, AI_BIAS_ST)
 
 
                     ' CropSendCommand reads the first 8 characters as address and length, so
@@ -431,7 +431,7 @@ Partial Public Class frmMain
                     c_startAdd = HexSubUInt(data.Ai.StartAddressStr, 0, 2)
 
 
-                    c_sendmsgby_addr = UInt16ToHex(c_startAdd + 56, 4)
+                    c_sendmsgby_addr = UInt16ToHex(c_startAdd + AI_SCLINFO_LN, 4)
                     info = c_sendmsgby_addr + "000C" + info
 
                     If CropSendCommand("W", info, 255) = "Fail" Then
