@@ -92,7 +92,8 @@ Public Class PortConfig
         m_strSendEnd = vbCr
         m_strReadEnd = vbCr
 
-        ' Default key values are considered to be the present AIOMigrator wise bezel label values
+        ' Registry keys of the module's USB device, by vendor and product ID; ReadPort and
+        ' frmSelectUSB look for the module under key1.
         m_usbCfg.key1 = "SYSTEM\\CurrentControlSet\\Enum\\USB\\Vid_0000&Pid_3210"
         ' In Visual Basic "\\" is not an escape, so these paths hold doubled backslashes.
         m_usbCfg.key2 = "SYSTEM\\CurrentControlSet\\Enum\\USB\\Vid_c251&Pid_1705"

@@ -30,7 +30,6 @@ Public Class PortSetting
         Me.baudrate = mConfig.BaudRate
 
         Me.DataBit = mConfig.DataBit
-        Me.DataBit = mConfig.DataBit
         Me.Parity = mConfig.Parity
         Me.StopBit = mConfig.StopBit
 

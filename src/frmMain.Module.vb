@@ -247,7 +247,6 @@ Partial Public Class frmMain
         strWrite = ""
         Pos1 = ""
         Pos2 = ""
-        Pos1 = ""
         strOutput = ""
         If strMode = "W" Then
             strWrite = strInput.Substring(8)

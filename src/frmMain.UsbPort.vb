@@ -29,8 +29,6 @@ Partial Public Class frmMain
                     Dim Key As String = strTmp.Split(CChar("="))(1)
                     ' it seems better to use something like this for calling msiexec (that way you don't need to rely on it being in the PATH)
                     Dim sysdir As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
-                    ' Builds the full path to msiexec from the system folder, so the call does not
-                    ' depend on PATH.
                     Dim UnInstaller As New ProcessStartInfo((sysdir & "\msiexec.exe"), "/x " & Key)
                     Process.Start(UnInstaller)
                     ' make sure your application isn't running when you try to uninstall it
