@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 Public Class frmSelectUSB
-    Private HKLM As Microsoft.Win32.RegistryKey
+    Private regKey As Microsoft.Win32.RegistryKey
     Private SUBKY As Microsoft.Win32.RegistryKey
     Public portName As String
     Private port As New PortConfig
@@ -11,7 +11,7 @@ Public Class frmSelectUSB
         Try
             ' Collection is 1-based while SelectedIndex is 0-based, hence the +1. Any registry
             ' failure sets portName to "Not Open Port" rather than throwing.
-            SUBKY = HKLM.OpenSubKey(colUsbAvailable.Item(cmbSelect.SelectedIndex + 1))
+            SUBKY = regKey.OpenSubKey(colUsbAvailable.Item(cmbSelect.SelectedIndex + 1))
             SUBKY = SUBKY.OpenSubKey("Device Parameters")
             portName = SUBKY.GetValue("PortName").ToString()
         Catch ex As Exception
@@ -30,11 +30,11 @@ Public Class frmSelectUSB
         Dim Key As String
         'get UsbAvailable
         Me.Text = "Select Module. - " + frmMain.ProgramName
-        HKLM = Registry.LocalMachine.OpenSubKey(port.UsbCfg.key1)
+        regKey = Registry.LocalMachine.OpenSubKey(port.UsbCfg.key1)
 
         ' Entries are added in collection order, so combo item i matches collection item i+1.
         For Each Key In colUsbAvailable
-            SUBKY = HKLM.OpenSubKey(Key)
+            SUBKY = regKey.OpenSubKey(Key)
             SUBKY = SUBKY.OpenSubKey("Device Parameters")
             portName = SUBKY.GetValue("PortName").ToString()
             cmbSelect.Items.Add(Key + " : " + portName)
