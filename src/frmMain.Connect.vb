@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Private Function Connecting() As Boolean
         Try
             Dim response As String
-            Dim versionStart As Integer
+            Dim modelEnd As Integer
             Dim prod_version As Single
             Dim sversion() As String
             Dim version As String
@@ -48,17 +48,17 @@ Partial Public Class frmMain
                 End If
                 response = clsFunc.HexSubStr(response, 0, 16)
                 ' The reply is expected as the model name, then " V", then the version. For "XX
-                ' V2.3", versionStart is 2, the model is "XX" and the version is "2.3". The first "
+                ' V2.3", modelEnd is 2, the model is "XX" and the version is "2.3". The first "
                 ' V" in any case splits the two parts.
-                versionStart = response.IndexOf(" V", StringComparison.CurrentCultureIgnoreCase)
-                If versionStart = -1 Then
+                modelEnd = response.IndexOf(" V", StringComparison.CurrentCultureIgnoreCase)
+                If modelEnd = -1 Then
                     'If Not check the product version and the Layer model
                     'we stop the Connecting process here
                     MessageBox.Show("Can't read product version.", "Error! - " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ClosePort()
                     Exit Function
                 End If
-                If String.Compare(response.Substring(0, versionStart).Trim, DataConfig.Model, True) <> 0 Then
+                If String.Compare(response.Substring(0, modelEnd).Trim, DataConfig.Model, True) <> 0 Then
                     ' If Not check the product version and the Layer model
                     'we stop the Connecting process here
                     MessageBox.Show("This module isn't " & DataConfig.Model & ".", "Warning! - " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -66,7 +66,7 @@ Partial Public Class frmMain
                     Exit Function
                 End If
                 ' Skip the two characters of " V" to reach the version digits.
-                version = response.Substring(versionStart + 2).Trim
+                version = response.Substring(modelEnd + 2).Trim
                 sversion = version.Split("."c)
                 For Each sv In sversion
                     If Not IsNumeric(sv) Then
